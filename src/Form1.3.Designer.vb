@@ -1,0 +1,52 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MakeAColor100TransparentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents WatermarksolidToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WatermarkoutlineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveClipboardImageToFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonMenuOther As System.Windows.Forms.Button
+    Friend WithEvents ContextMenuStripOther As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ImageInformationToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConvertAny2Any As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyFilename As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator26 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PictureBoxHelp As System.Windows.Forms.PictureBox
+    Friend WithEvents ContextMenuStripUndo As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Undo2Backups As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Deletelastobject As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteAllObjects As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator30 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NextPageToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PriorPageToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RotateZoomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RestorePage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Executemarkups As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RegenerateObjects As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LineMethodToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitImageToolStripMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CombineToolStripMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PDFConversions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator29 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenTemporaryFolders As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenErrorLog As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageListButtons As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuStripOCR As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OCROtherLanguages As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRGerman As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCREnglish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRFrench As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRItalian As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRDutch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRPortuguese As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRSpanish As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OCRDefaultLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator28 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,57 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Drawlines As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawRectangle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawRoundedRectangle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawArrow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawFreehand As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawIrregular As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawBubble As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawEllipse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBoxTile As System.Windows.Forms.PictureBox
+    Friend WithEvents CommonShortcutKeys As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NumberingTool As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBoxUtil As System.Windows.Forms.PictureBox
+    Friend WithEvents PrintMarkupPage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintDialog2 As System.Windows.Forms.PrintDialog
+    Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents ToolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator35 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ScreenshotMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScreenshotMenu2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScreenshotMenu15sec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScreenshotMenuOther As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator38 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Deleteallmarkups2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteLastMarkup2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MakeWhiteTransparentToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PictureBoxCursorPath As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCursorFlood As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCursorPick As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxCursorPen As System.Windows.Forms.PictureBox
+    Friend WithEvents ChangeDefaultColor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator27 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator32 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GetVolumeInfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Openlastscreenshot As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator36 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StampBarcode1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StampBarcode2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckBoxLock As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxPan As System.Windows.Forms.CheckBox
+    Friend WithEvents OtherRotation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuResize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TotalBlankToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyClipbordFull As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LabelToolTip As System.Windows.Forms.Label
+    Friend WithEvents ImageListButtons2 As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuConfirm As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents YesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

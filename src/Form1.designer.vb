@@ -1,0 +1,53 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ButtonNext As System.Windows.Forms.Button
+    Friend WithEvents ButtonRotate270 As System.Windows.Forms.Button
+    Friend WithEvents ButtonRotate90 As System.Windows.Forms.Button
+    Friend WithEvents ButtonZoomCancel As System.Windows.Forms.Button
+    Friend WithEvents ButtonZoomOut As System.Windows.Forms.Button
+    Friend WithEvents ButtonZoomin As System.Windows.Forms.Button
+    Friend WithEvents ButtonSize As System.Windows.Forms.Button
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabelPage As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelError As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelName As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents LabelPagesFiles1 As System.Windows.Forms.Label
+    Friend WithEvents ContextMenuStripHelp As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpgradeInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DaldanorIncWebSiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RegistrationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemFaq As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LabelInstructions As System.Windows.Forms.Label
+    Friend WithEvents ContextMenuStripFile As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecentFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NextFileToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PriorFileToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PrintToolStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenBlankSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Recent6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripMarkup As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RedactHighlightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawShapesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FromClipboardToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
