@@ -94,7 +94,7 @@ Partial Public Class Form1
 	End Sub
 	Public Sub openOCRtextfile()
 		Try
-			Dim filen As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\ZalraRo\ocr.txt"
+			Dim filen As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & IO.Path.DirectorySeparatorChar & "ZalraRo" & IO.Path.DirectorySeparatorChar & "ocr.txt"
 			' Nothing happens if no OCR text has been written yet. Otherwise the file opens in the
 			' shell's default program for .txt files.
 			If File.Exists(filen) Then
@@ -122,7 +122,7 @@ Partial Public Class Form1
 			Dim gp As Graphics = Graphics.FromImage(bm)
 			gp.Clear(Color.White)
 			bm.SetResolution(200, 200)
-			Dim filen As String = tempfolder & "\blanksheet.png"
+			Dim filen As String = tempfolder & IO.Path.DirectorySeparatorChar & "blanksheet.png"
 			Try
 				bm.Save(filen, Imaging.ImageFormat.Png)
 			Catch ex As System.Exception
@@ -170,7 +170,7 @@ Partial Public Class Form1
 				frmMain.helpmessage(" Resolution can be Set In Reformat Option", 0, 1)
 				bm.SetResolution(100, 100)
 			End If
-			Dim filen As String = tempfolder & "\clipboard.png"
+			Dim filen As String = tempfolder & IO.Path.DirectorySeparatorChar & "clipboard.png"
 			bm.Save(filen, Imaging.ImageFormat.Png)
 			Application.DoEvents()
 			sourcefile = filen
@@ -393,10 +393,10 @@ Partial Public Class Form1
 		Dim setupfile As String = ""
 		Try
 			' A setup3.xml beside the executable takes precedence over the one in xmlfolder2.
-			If File.Exists(Application.StartupPath & "\setup3.xml") Then
-				setupfile = Application.StartupPath & "\setup3.xml"
+			If File.Exists(Application.StartupPath & IO.Path.DirectorySeparatorChar & "setup3.xml") Then
+				setupfile = Application.StartupPath & IO.Path.DirectorySeparatorChar & "setup3.xml"
 			Else
-				setupfile = xmlfolder2 & "\setup3.xml"
+				setupfile = xmlfolder2 & IO.Path.DirectorySeparatorChar & "setup3.xml"
 			End If
 			Dim newcode As String = InputBox("Please enter the 24-character Registration Code " & vbCrLf & "(exact spelling, case-sensitive).", "Registration Code", "")
 			' Blank input or Cancel writes nothing. Otherwise the whole file is replaced with
@@ -540,7 +540,7 @@ Partial Public Class Form1
 		Try
 			Dim tf As String
 			tf = System.IO.Path.GetTempPath()
-			Dim errfile As String = tf & "\errorlog.txt"
+			Dim errfile As String = tf & IO.Path.DirectorySeparatorChar & "errorlog.txt"
 			' Only the length of the log is read, and it is deleted when it is over 1000 bytes. A
 			' missing log throws and is ignored.
 			Dim myStream As New FileStream(errfile, FileMode.Open, FileAccess.Read)

@@ -385,7 +385,7 @@ Partial Public Class Form1
                 codex_info = ii
                 If codex_info.MimeType = "image/tiff" Then codexinfo = codex_info
             Next
-            Dim tstfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\compatibilitytest.tif"
+            Dim tstfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & IO.Path.DirectorySeparatorChar & "compatibilitytest.tif"
             Dim btmp As Bitmap = New Bitmap(20, 20, PixelFormat.Format24bppRgb)
             eps.Param(0) = New EncoderParameter(Encoder.Compression, CLng(EncoderValue.CompressionCCITT4))
 

@@ -253,7 +253,7 @@ Partial Public Class Form1
             myProcess = New System.Diagnostics.Process
             ' Started through the shell association for PDF files. A missing file or viewer lands
             ' in the Catch.
-            vlocation = Application.StartupPath + "\" + "ZalraRo_user_guide.pdf"
+            vlocation = Application.StartupPath + IO.Path.DirectorySeparatorChar + "ZalraRo_user_guide.pdf"
             myProcess.StartInfo.FileName = vlocation
             myProcess.Start()
             myProcess = Nothing

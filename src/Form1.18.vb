@@ -590,7 +590,7 @@ Partial Public Class Form1
         End If
 
         ' Opening the last screenshot is offered only when screenshot.png exists in tempfolder.
-        If File.Exists(tempfolder & "\screenshot.png") Then
+        If File.Exists(tempfolder & IO.Path.DirectorySeparatorChar & "screenshot.png") Then
             Openlastscreenshot.Enabled = True
         Else
             Openlastscreenshot.Enabled = False

@@ -258,7 +258,7 @@ Partial Public Class Form1
         Dim tempdisplay As String = System.IO.Path.GetTempPath
         ' This path must match the one built in ContextMenuStripHelp_Opening, which enables the
         ' log menu item.
-        Dim filelog As String = tempdisplay & "\errorlog.txt"
+        Dim filelog As String = tempdisplay & IO.Path.DirectorySeparatorChar & "errorlog.txt"
         Dim logtext As String = DateTime.Now & " " & code & "  " & msg & vbCrLf
         ' FileShare.None makes a second simultaneous writer fail. There is no Try here, so an open
         ' or write failure goes back to the caller.
@@ -305,7 +305,7 @@ Partial Public Class Form1
                 temp_backup(1).Dispose()
                 temp_backup(1) = Nothing
             End If
-            GC.Collect()
+            System.GC.Collect()
         Catch exc As Exception
             frmMain.reporterror("E511", exc.Message)
         End Try
@@ -486,7 +486,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStripHelp_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripHelp.Opening
         Dim filelog As String
         Dim tempdisplay As String = System.IO.Path.GetTempPath
-        filelog = tempdisplay & "\errorlog.txt"
+        filelog = tempdisplay & IO.Path.DirectorySeparatorChar & "errorlog.txt"
         If File.Exists(filelog) = True Then
             OpenErrorLog.Enabled = True
         Else

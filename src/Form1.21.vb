@@ -93,7 +93,7 @@ Partial Public Class Form1
             If (bits2 = 32 And sourcebits <> 32) Then
                 Dim hres As Integer = CInt(img.HorizontalResolution)
                 Dim vres As Integer = CInt(img.VerticalResolution)
-                targetbitmap = New Bitmap(img.Width, img.Height, PixelFormat.Format24bppRgb)
+                targetbitmap = New Bitmap(img.Width, img.Height, Imaging.PixelFormat.Format24bppRgb)
                 notUsed = Graphics.FromImage(targetbitmap)
                 notUsed.Clear(Color.White)
                 Dim rectsource = New Rectangle(0, 0, img.Width, img.Height)
@@ -331,7 +331,7 @@ Partial Public Class Form1
                 ' Dropping the leading "1" restores the padded number. Page 0 gives 10001 → "0001"
                 ' and page 1 gives "0002".
                 endingzeros = (startingnumber2).ToString.Substring(1)
-                targetFileName2 = pathName & "\" & fileName & endingzeros & extensionName
+                targetFileName2 = pathName & IO.Path.DirectorySeparatorChar & fileName & endingzeros & extensionName
                 Select Case extensionName
                     Case ".tif"
                         sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Tiff)

@@ -232,7 +232,7 @@ Partial Public Class Form1
     Private Sub Openlastscreenshot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Openlastscreenshot.Click
 
         Dim newfile As String
-        newfile = tempfolder & "\screenshot.png"
+        newfile = tempfolder & IO.Path.DirectorySeparatorChar & "screenshot.png"
 
         System.Windows.Forms.Application.DoEvents()
 

@@ -109,7 +109,7 @@ Partial Public Class Form1
             End If
 
             ' save preferences
-            Dim strFile As String = xmlfolder & "\setup2.xml"
+            Dim strFile As String = xmlfolder & IO.Path.DirectorySeparatorChar & "setup2.xml"
             ' The settings file is created or overwritten.
             Dim myXmlTextWriter As New System.Xml.XmlTextWriter(strFile, System.Text.Encoding.UTF8)
             'Next, generate the file using the WriteXX methods of the XmlTextWriter class:

@@ -32,29 +32,29 @@ Partial Public Class Form1
 
             Array.Clear(thumbs, 0, 9999)
 
-            tempfolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\DaldanorApps\Imagistik"
-            xmlfolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\DaldanorApps\imagistikXML"
+            tempfolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & IO.Path.DirectorySeparatorChar & "DaldanorApps" & IO.Path.DirectorySeparatorChar & "Imagistik"
+            xmlfolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & IO.Path.DirectorySeparatorChar & "DaldanorApps" & IO.Path.DirectorySeparatorChar & "imagistikXML"
             If Not Directory.Exists(xmlfolder) Then Directory.CreateDirectory(xmlfolder)
 
-            xmlfolder2 = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\DaldanorApps\imagistikXML"
+            xmlfolder2 = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & IO.Path.DirectorySeparatorChar & "DaldanorApps" & IO.Path.DirectorySeparatorChar & "imagistikXML"
             If Not Directory.Exists(xmlfolder2) Then Directory.CreateDirectory(xmlfolder2)
 
-            tempfoldertemp = tempfolder & "\temp"
+            tempfoldertemp = tempfolder & IO.Path.DirectorySeparatorChar & "temp"
             ' CreateDirectory also creates the missing parent tempfolder.
             If Not Directory.Exists(tempfoldertemp) Then Directory.CreateDirectory(tempfoldertemp)
 
-            tempfolderpages = tempfolder & "\pages\"
+            tempfolderpages = tempfolder & IO.Path.DirectorySeparatorChar & "pages" & IO.Path.DirectorySeparatorChar
             If Not Directory.Exists(tempfolderpages) Then Directory.CreateDirectory(tempfolderpages)
 
-            file_instance = tempfolder & "\instance.bmp"
+            file_instance = tempfolder & IO.Path.DirectorySeparatorChar & "instance.bmp"
 
             Dim path As String
             ' A setup3.xml next to the executable takes precedence over the shared copy in common
             ' application data.
-            If File.Exists(Application.StartupPath & "\setup3.xml") Then
-                path = Application.StartupPath & "\setup3.xml"  'update search    7-25-2012
+            If File.Exists(Application.StartupPath & IO.Path.DirectorySeparatorChar & "setup3.xml") Then
+                path = Application.StartupPath & IO.Path.DirectorySeparatorChar & "setup3.xml"  'update search    7-25-2012
             Else
-                path = xmlfolder2 & "\setup3.xml"
+                path = xmlfolder2 & IO.Path.DirectorySeparatorChar & "setup3.xml"
             End If
 
             ' The key file is read only when there is no preregistration string of 4 or more
@@ -102,7 +102,7 @@ Partial Public Class Form1
             End If
 
 
-            path = xmlfolder & "\setup1.xml"
+            path = xmlfolder & IO.Path.DirectorySeparatorChar & "setup1.xml"
 
             Try
                 'read setup values from xml file
@@ -159,7 +159,7 @@ Partial Public Class Form1
             If panning = True Then setpanscroll(True)
 
             Dim recent As String = ""
-            path = xmlfolder & "\setup2.xml"
+            path = xmlfolder & IO.Path.DirectorySeparatorChar & "setup2.xml"
 
             Try
                 Dim dData As New DataSet, dRow As DataRow

@@ -47,7 +47,7 @@ Partial Public Class Form1
                     ' not overwritten. report.xps then becomes report<ticks>.tif rather than
                     ' report.tif.
                     If File.Exists(xpssource) Then
-                        xpssource = Path.GetDirectoryName(xpssource) & "\" & Path.GetFileNameWithoutExtension(xpssource) & CStr(Now.Ticks) & ".tif"
+                        xpssource = Path.GetDirectoryName(xpssource) & IO.Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(xpssource) & CStr(Now.Ticks) & ".tif"
                     End If
                     Dim res As Integer = -1
                     ' f is FilterIndex - 1, so 6 means the "XPS as Tiff - Monochrome" entry. Every

@@ -48,14 +48,14 @@ Partial Public Class Form1
         ' thumbs must hold at least 9999 elements, or Array.Clear throws here, outside any Try.
         Array.Clear(thumbs, 0, 9999)
         PictureBox2.Enabled = True
-        GC.Collect()
+        System.GC.Collect()
         Application.DoEvents()
 
         Try
             ' Image.FromFile keeps its file locked until the image is disposed, so decoding a copy
             ' leaves the user's file free. Ticks make the name unique per open. For example,
             ' "...\638000000000000000.tif" becomes "...\638000000000000000.jpg" for a JPEG source.
-            tempsourcefile = tempfoldertemp & "\" & Now.Ticks & ".tif"
+            tempsourcefile = tempfoldertemp & IO.Path.DirectorySeparatorChar & Now.Ticks & ".tif"
             tempsourcefile = IO.Path.ChangeExtension(tempsourcefile, IO.Path.GetExtension(currentfile))
 
             Try
@@ -97,7 +97,7 @@ Partial Public Class Form1
                     Try
                         ' The "B" suffix keeps this name distinct from the first copy even if
                         ' Ticks has not advanced.
-                        tempsourcefileB = tempfoldertemp & "\" & Now.Ticks & "B.tif" 'prepare secondary file
+                        tempsourcefileB = tempfoldertemp & IO.Path.DirectorySeparatorChar & Now.Ticks & "B.tif" 'prepare secondary file
                         tempsourcefileB = IO.Path.ChangeExtension(tempsourcefileB, IO.Path.GetExtension(currentfile))
 
                         Try

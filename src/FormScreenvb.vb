@@ -29,7 +29,7 @@ Public Class FormScreenvb
     Try
       ' Saved as PNG under tempfolder, replacing any earlier screenshot.png, before sourcefile
       ' points at it and the main window opens it.
-      Dim file As String = tempfolder & "\screenshot.png"
+      Dim file As String = tempfolder & IO.Path.DirectorySeparatorChar & "screenshot.png"
       screenshot.Save(file, System.Drawing.Imaging.ImageFormat.Png)
       Application.DoEvents()
       sourcefile = file

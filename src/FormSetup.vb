@@ -22,7 +22,7 @@ Public Class FormSetup
         noaction = True ' prevent event actions during load
 
         ' set file
-        xml = xmlfolder + "\setup1.xml"
+        xml = xmlfolder + IO.Path.DirectorySeparatorChar & "setup1.xml"
         LabelXMLLocation.Text = xml
 
         ' set display combobox

@@ -1,15 +1,15 @@
 Module ModuleFlooding
 
-    Public Declare Function GetDC Lib "user32" (ByVal hWnd As Integer) As Integer
-    Public Declare Function CreateCompatibleDC Lib "gdi32" (ByVal hdc As Integer) As Integer
-    Public Declare Function SelectObject Lib "gdi32" (ByVal hdc As Integer, ByVal hObject As Integer) As Integer
-    Public Declare Function DeleteDC Lib "gdi32" (ByVal hdc As Integer) As Integer
+    Public Declare Function GetDC Lib "user32" (ByVal hWnd As IntPtr) As IntPtr
+    Public Declare Function CreateCompatibleDC Lib "gdi32" (ByVal hdc As IntPtr) As IntPtr
+    Public Declare Function SelectObject Lib "gdi32" (ByVal hdc As IntPtr, ByVal hObject As IntPtr) As IntPtr
+    Public Declare Function DeleteDC Lib "gdi32" (ByVal hdc As IntPtr) As Integer
 
-    Public Declare Function DeleteObject Lib "GDI32.DLL" (ByVal hpal As Integer) As Integer
-    Public Declare Function ReleaseDC Lib "user32" (ByVal hWnd As Integer, ByVal hdc As Integer) As Integer
+    Public Declare Function DeleteObject Lib "GDI32.DLL" (ByVal hpal As IntPtr) As Integer
+    Public Declare Function ReleaseDC Lib "user32" (ByVal hWnd As IntPtr, ByVal hdc As IntPtr) As Integer
 
     Public Declare Function CreateSolidBrush Lib "gdi32" (ByVal crColor As Integer) As IntPtr
-    Public Declare Function ExtFloodFill Lib "gdi32" (ByVal hDC As Integer, ByVal x As Int32, ByVal y As Int32, ByVal crColor As Int32, ByVal wFillType As Int32) As Integer
+    Public Declare Function ExtFloodFill Lib "gdi32" (ByVal hDC As IntPtr, ByVal x As Int32, ByVal y As Int32, ByVal crColor As Int32, ByVal wFillType As Int32) As Integer
 
     'lock bits version
     Function RenderTransparent(ByVal origcolor As System.Drawing.Color, ByVal op As Byte) As Integer
@@ -92,7 +92,7 @@ Module ModuleFlooding
             wd = CInt(img.HorizontalResolution)
             ht = CInt(img.VerticalResolution)
 
-            Dim dc As Integer, temp_hdc As Integer, himg As IntPtr, f As IntPtr
+            Dim dc As IntPtr, temp_hdc As IntPtr, himg As IntPtr, f As IntPtr
 
             dc = GetDC(0)
             temp_hdc = CreateCompatibleDC(dc)
@@ -101,7 +101,7 @@ Module ModuleFlooding
 
             ' GetHbitmap makes a GDI copy of img. The fill is drawn on that copy, not on img
             ' itself.
-            f = CType(SelectObject(temp_hdc, CInt(himg)), IntPtr)
+            f = CType(SelectObject(temp_hdc, himg), IntPtr)
 
             Dim crefill As Integer
             crefill = fillcolor.ToArgb()
@@ -110,7 +110,7 @@ Module ModuleFlooding
             ptr = CreateSolidBrush(ColorTranslator.ToWin32(fillcolor))
             Dim hFPBrush As IntPtr
 
-            hFPBrush = CType(SelectObject(temp_hdc, CInt(ptr)), IntPtr)
+            hFPBrush = CType(SelectObject(temp_hdc, ptr), IntPtr)
 
             Dim col As Color
 
@@ -130,13 +130,13 @@ Module ModuleFlooding
             ' Deleting the DC first releases the selected brush and bitmap, so both can then be
             ' deleted.
             DeleteDC(temp_hdc)
-            DeleteObject(CInt(ptr))
+            DeleteObject(ptr)
             ' The copy is made before himg is deleted, because the image built from the handle
             ' needs it.
             img = CType(Image.FromHbitmap(himg).Clone(), Bitmap)
             img.SetResolution(wd, ht)
 
-            i = DeleteObject(CInt(himg))
+            i = DeleteObject(himg)
 
             ' A bitmap rebuilt from a GDI handle carries no alpha.
             outputbits = 24

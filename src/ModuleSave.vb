@@ -51,7 +51,7 @@ Module ModuleSave
                 If TiffdecoderON = True Then
                     Dim myduration As System.Windows.Media.Imaging.BitmapCreateOptions = System.Windows.Media.Imaging.BitmapCreateOptions.None
                     Dim mydecoderCacheoption As System.Windows.Media.Imaging.BitmapCacheOption = System.Windows.Media.Imaging.BitmapCacheOption.None
-                    Dim tmptifftempfolder As String = tempfoldertemp & "\x" & Now.Ticks & ".tif"
+                    Dim tmptifftempfolder As String = tempfoldertemp & IO.Path.DirectorySeparatorChar & "x" & Now.Ticks & ".tif"
                     ' The existing output file is decoded from a copy in the temp folder, so the
                     ' decoder's stream never holds outputfile open. outputfile is deleted and
                     ' replaced at the end.
@@ -565,7 +565,7 @@ Module ModuleSave
                 frmMain.helpmessage("Process completed", 0, 0)
             Catch ex As Exception
                 Try
-                    Dim tempfile1 As String = Path.GetDirectoryName(outputfile) & "\" & Path.GetFileNameWithoutExtension(outputfile) & Now.Ticks & Path.GetExtension(outputfile)
+                    Dim tempfile1 As String = Path.GetDirectoryName(outputfile) & IO.Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(outputfile) & Now.Ticks & Path.GetExtension(outputfile)
                     File.Copy(tempfilex1, tempfile1)
                     MessageBox.Show("Could not overwrite file because it is in use." & ControlChars.CrLf & "Instead file was saved as " & tempfile1, "Please note", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     frmMain.helpmessage("Process completed", 0, 0)

@@ -1,0 +1,3 @@
+Public Class FormCrop
+
+End Class
