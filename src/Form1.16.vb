@@ -58,7 +58,7 @@ Partial Public Class Form1
                         ' dragrect holds the shape's top-left corner in screen units; both corners
                         ' are scaled to page units.
                         Dim startpoint As New System.Drawing.PointF(ModuleGlobal.dragrect.X * ModuleGlobal.ratiox, ModuleGlobal.dragrect.Y * ModuleGlobal.ratioy)
-                        Dim endpoint As New System.Drawing.PointF(PanelResize.Left * ModuleGlobal.ratiox, PanelResize.Top * ModuleGlobal.ratioy)
+                        Dim endpoint As New System.Drawing.PointF((PanelResize.Left - PictureBox2.Left) * ModuleGlobal.ratiox, (PanelResize.Top - PictureBox2.Top) * ModuleGlobal.ratioy)
 
                         ' A side shorter than 5 page units hides the handle and keeps the previous
                         ' path.
@@ -82,9 +82,9 @@ Partial Public Class Form1
                         PanelResize.Top = PanelResize.Top + (e.Y - startpointA.Y)
 
                         Dim startpoint As New System.Drawing.PointF(ModuleGlobal.dragrect.X * ModuleGlobal.ratiox, ModuleGlobal.dragrect.Y * ModuleGlobal.ratioy)
-                        Dim endpoint_right_top As New System.Drawing.PointF(PanelResize.Left * ModuleGlobal.ratiox, startpoint.Y)
-                        Dim endpoint_right_bottom As New System.Drawing.PointF(PanelResize.Left * ModuleGlobal.ratiox, PanelResize.Top * ModuleGlobal.ratioy)
-                        Dim endpoint_left_bottom As New System.Drawing.PointF(startpoint.X, PanelResize.Top * ModuleGlobal.ratioy)
+                        Dim endpoint_right_top As New System.Drawing.PointF((PanelResize.Left - PictureBox2.Left) * ModuleGlobal.ratiox, startpoint.Y)
+                        Dim endpoint_right_bottom As New System.Drawing.PointF((PanelResize.Left - PictureBox2.Left) * ModuleGlobal.ratiox, (PanelResize.Top - PictureBox2.Top) * ModuleGlobal.ratioy)
+                        Dim endpoint_left_bottom As New System.Drawing.PointF(startpoint.X, (PanelResize.Top - PictureBox2.Top) * ModuleGlobal.ratioy)
                         ' Corner size in page units, rounded to an Integer. Example: ratiox 2.5
                         ' gives 50.
                         Dim radius As Integer = 20 * ModuleGlobal.ratiox
@@ -121,7 +121,7 @@ Partial Public Class Form1
                         PanelResize.Top = PanelResize.Top + (e.Y - startpointA.Y)
 
                         Dim startpoint As New System.Drawing.PointF(ModuleGlobal.dragrect.X * ModuleGlobal.ratiox, ModuleGlobal.dragrect.Y * ModuleGlobal.ratioy)
-                        Dim endpoint As New System.Drawing.PointF(PanelResize.Left * ModuleGlobal.ratiox, PanelResize.Top * ModuleGlobal.ratioy)
+                        Dim endpoint As New System.Drawing.PointF((PanelResize.Left - PictureBox2.Left) * ModuleGlobal.ratiox, (PanelResize.Top - PictureBox2.Top) * ModuleGlobal.ratioy)
 
                         If endpoint.X - startpoint.X < 5 Or endpoint.Y - startpoint.Y < 5 Then PanelResize.Visible = False : Exit Sub
 

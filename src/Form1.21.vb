@@ -161,7 +161,7 @@ Partial Public Class Form1
             corners(selectedpathpoint).X = corners(selectedpathpoint).X + (pt.X * ratiox)
             corners(selectedpathpoint).Y = corners(selectedpathpoint).Y + (pt.Y * ratioy)
             mPaths(currentitem).AddLines(corners)
-            If mArray(mCount, 15) = 1 Then mPaths(mCount).CloseFigure()
+            If mArray(currentitem, 15) = 1 Then mPaths(currentitem).CloseFigure()
             frmMain.PictureBox2.Refresh()
         Catch ex As Exception
             frmMain.reporterror("E128b", ex.Message)

@@ -12,6 +12,7 @@ Public Class AppHost
 
     Private Shared domain As AppDomain
     Private Shared driver As AppDriver
+    Private Shared uiThread As Thread
 
     ''' <summary>Runs steps on the running program's UI thread; modal dialogs that the steps open
     ''' are answered by the handlers registered with Dialogs.Answer.</summary>
@@ -23,16 +24,63 @@ Public Class AppHost
         If failure <> "" Then Throw New Exception(failure)
     End Sub
 
+    ''' <summary>Mono's file dialogs sometimes fail while Form1 is built here (a duplicate entry in its
+    ''' list of mounts); a start that ends that way is tried again in a new domain.</summary>
     Private Shared Sub Start()
         Dim bin As String = Path.GetDirectoryName(GetType(AppHost).Assembly.Location)
-        Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "ZalraRo.exe.config")}
-        domain = AppDomain.CreateDomain("ZalraRo", Nothing, setup)
-        Dim t As New Thread(Sub() domain.ExecuteAssemblyByName("ZalraRo"))
-        t.SetApartmentState(ApartmentState.STA)
-        t.IsBackground = True
-        t.Start()
-        driver = CType(domain.CreateInstanceAndUnwrap(GetType(AppDriver).Assembly.FullName, GetType(AppDriver).FullName), AppDriver)
-        driver.WaitForMainForm()
+        For attempt As Integer = 1 To 3
+            Dim setup As New AppDomainSetup With {.ApplicationBase = bin, .ConfigurationFile = Path.Combine(bin, "ZalraRo.exe.config")}
+            Dim d As AppDomain = AppDomain.CreateDomain("ZalraRo" & attempt, Nothing, setup)
+            Dim dr = CType(d.CreateInstanceAndUnwrap(GetType(AppDriver).Assembly.FullName, GetType(AppDriver).FullName), AppDriver)
+            Dim t As New Thread(Sub()
+                                    Try
+                                        dr.WatchStart()
+                                        d.ExecuteAssemblyByName("ZalraRo")
+                                    Catch ex As Exception
+                                    End Try
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            Dim until As Date = Now.AddSeconds(60)
+            Do Until dr.Started OrElse Not t.IsAlive OrElse Now > until
+                Thread.Sleep(100)
+            Loop
+            If t.IsAlive AndAlso Now <= until Then
+                domain = d
+                driver = dr
+                uiThread = t
+                Exit Sub
+            End If
+        Next
+        Throw New Exception("the program did not start")
+    End Sub
+
+    ''' <summary>Exits the program as a user does, after the last test: the demo version shows
+    ''' FormDemo on the way out (Form1_FormClosing).</summary>
+    Public Shared Sub ExitProgram()
+        If domain Is Nothing Then Exit Sub
+        Run(AddressOf ExitSteps)
+        Assert.True(uiThread.Join(30000), "the program did not end")
+        Assert.Contains("FormDemo", driver.SeenDialogs)
+    End Sub
+    Shared Sub ExitSteps()
+        Dialogs.Answer("FormClosingPrompt", Dialogs.Tagged("close"))
+        Dialogs.Answer("FormDemo", Dialogs.Click("ButtonClose"))
+        frmMain.Close()
+    End Sub
+End Class
+
+''' <summary>Every test class belongs to this collection; its fixture ends the program after the last test.</summary>
+<CollectionDefinition("App")>
+Public Class AppCollection
+    Implements ICollectionFixture(Of AppExit)
+End Class
+
+Public Class AppExit
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppHost.ExitProgram()
     End Sub
 End Class
 
@@ -40,18 +88,30 @@ End Class
 Public Class AppDriver
     Inherits MarshalByRefObject
 
-    Public Sub WaitForMainForm()
-        Dim until As Date = Now.AddSeconds(60)
-        Do While Now < until
-            Dim f As Form1 = frmMain
-            If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso f.Visible Then
-                f.Invoke(New Action(AddressOf Dialogs.StartWatching))
-                Exit Sub
-            End If
-            Thread.Sleep(100)
-        Loop
-        Throw New Exception("the main form did not start")
+    Private Shared shown As Boolean
+
+    ''' <summary>Called on the program's thread before it starts: nothing in the program is touched
+    ''' from another thread until its main form is up and idle.</summary>
+    Public Sub WatchStart()
+        AddHandler Application.Idle, AddressOf Idle
     End Sub
+
+    Private Shared Sub Idle(ByVal sender As Object, ByVal e As EventArgs)
+        If frmMain Is Nothing OrElse Not frmMain.Visible Then Exit Sub
+        RemoveHandler Application.Idle, AddressOf Idle
+        Dialogs.StartWatching()
+        shown = True
+    End Sub
+
+    Public Function SeenDialogs() As String()
+        Return Dialogs.Seen.ToArray()
+    End Function
+
+    Public ReadOnly Property Started As Boolean
+        Get
+            Return shown
+        End Get
+    End Property
 
     Public Function Run(ByVal steps As Action) As String
         Dim failure As String = ""
@@ -104,7 +164,7 @@ Public Module Dialogs
                 If a.Key = f.GetType.Name OrElse a.Key = f.Text Then
                     Seen.Add(a.Key)
                     answers.RemoveAt(i)
-                    a.Value(f)
+                    a.Value.Invoke(f)
                     Exit For
                 End If
             Next
