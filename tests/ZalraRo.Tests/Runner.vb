@@ -25,6 +25,9 @@ Public Module Runner
                                    Console.WriteLine("[ERROR] " & i.MesssageType.ToString & vbLf & i.ExceptionMessage & vbLf & i.ExceptionStackTrace)
                                End Sub
             r.OnExecutionComplete = Sub(i) finished.Set()
+            ' ZALRARO_TESTS (part of a test's full name) runs only the tests that match.
+            Dim only As String = Environment.GetEnvironmentVariable("ZALRARO_TESTS")
+            If only <> "" Then r.TestCaseFilter = Function(tc) tc.DisplayName.Contains(only)
             r.Start(parallel:=False)
             finished.WaitOne()
             Do While r.Status <> AssemblyRunnerStatus.Idle
