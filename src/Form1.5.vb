@@ -285,10 +285,11 @@ Partial Public Class Form1
                 Dim ctr As Integer
                 For Each arg As String In Environment.GetCommandLineArgs
                     ' Split arguments are rejoined with spaces, so a path broken at its spaces
-                    ' comes back whole, with one trailing space.
+                    ' comes back whole; the trailing space is trimmed after the loop.
                     If ctr > 0 Then cmd = cmd & arg & " "  ' skip first in array - filename of executing program 
                     ctr += 1
                 Next
+                cmd = cmd.TrimEnd(" "c)
 
                 ' A leading # is removed, and the rest is used as the exact file name.
                 If cmd.StartsWith("#") Then  'instance passed from active Daldanor app bearing X V O P I I  extensions - must make temp copy
