@@ -224,7 +224,7 @@ Partial Public Class Form1
 		End If
 		Try
 			Dim pp As New System.Diagnostics.Process
-			pp.StartInfo.FileName = """" & newapp & """"
+			pp.StartInfo.FileName = newapp
 			pp.StartInfo.Arguments = currfile
 			pp.Start()
 		Catch ex As System.Exception

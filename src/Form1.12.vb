@@ -493,10 +493,14 @@ Partial Public Class Form1
                         Else
                             e.Graphics.DrawPath(Paint_Pen2, mPaths(index))
                             ' A straight line's hit area is the line widened by a 10 * ratiox pen,
-                            ' so a thin line can still be clicked.
+                            ' so a thin line can still be clicked. libgdiplus leaves a path unwidened, so the band
+                            ' is built from the end points: 5 * ratiox on each side of the line.
                             Dim _path1 As New GraphicsPath
-                            _path1 = mPaths(index).Clone
-                            _path1.Widen(New Pen(Color.Black, 10 * ratiox))
+                            Dim lp0 As PointF = mPaths(index).PathPoints(0)
+                            Dim lp1 As PointF = mPaths(index).GetLastPoint()
+                            Dim lw As Single = CSng(5 * ratiox / Math.Max(1, Math.Sqrt((lp1.X - lp0.X) ^ 2 + (lp1.Y - lp0.Y) ^ 2)))
+                            Dim ln As New PointF(-(lp1.Y - lp0.Y) * lw, (lp1.X - lp0.X) * lw)
+                            _path1.AddPolygon(New PointF() {New PointF(lp0.X + ln.X, lp0.Y + ln.Y), New PointF(lp1.X + ln.X, lp1.Y + ln.Y), New PointF(lp1.X - ln.X, lp1.Y - ln.Y), New PointF(lp0.X - ln.X, lp0.Y - ln.Y)})
                             mRegions(index) = New Region(_path1)
                             e.Graphics.ResetTransform()
                         End If

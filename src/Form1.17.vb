@@ -85,6 +85,8 @@ Partial Public Class Form1
                 SizeMode = 3
             Else
                 If displaysize = "size_width" Then
+                    ' Actual size is scale 1; size_it_zoom keeps the scale in that mode.
+                    displayscale = 1
                     size2actual()
                     SizeMode = 1
                 Else

@@ -162,7 +162,7 @@ Partial Public Class Form1
         End If
 
         ' Inserting from the clipboard is offered only when it holds a bitmap.
-        If System.Windows.Forms.Clipboard.GetDataObject().GetDataPresent(DataFormats.Bitmap) = False Then
+        If System.Windows.Forms.Clipboard.ContainsData(DataFormats.Bitmap) = False Then
             FromClipboardToolStripMenuItem.Enabled = False
         Else
             FromClipboardToolStripMenuItem.Enabled = True
@@ -581,7 +581,7 @@ Partial Public Class Form1
         End If
 
         ' Saving and pasting both need a bitmap on the clipboard.
-        If Clipboard.GetDataObject().GetDataPresent(DataFormats.Bitmap) = True Then
+        If Clipboard.GetDataObject()?.GetDataPresent(DataFormats.Bitmap) = True Then
             SaveClipboardImageToFile.Enabled = True
             PasteToolStripMenuItem1.Enabled = True
         Else

@@ -392,6 +392,9 @@ Partial Public Class Form1
                         PictureBox2.Image = Nothing
                     Catch exlk As Exception
                     End Try
+                    ' The page's resolution, for a version file that carries none (libgdiplus writes none).
+                    Dim pagehres As Single = img.HorizontalResolution
+                    Dim pagevres As Single = img.VerticalResolution
                     Try
                         img.Dispose()
                         img = Nothing
@@ -410,6 +413,7 @@ Partial Public Class Form1
                     ' A Bitmap built from a file keeps that file open until the bitmap is
                     ' disposed.
                     img = New Bitmap(currentfile)
+                    If img.HorizontalResolution < 1 Then img.SetResolution(pagehres, pagevres)
                     size_it_zoom()
                     frmMain.PictureBox2.Refresh()
                     ' Source and output depth follow the restored file, which may differ from the

@@ -333,8 +333,11 @@ Partial Public Class Form1
                 endingzeros = (startingnumber2).ToString.Substring(1)
                 targetFileName2 = pathName & IO.Path.DirectorySeparatorChar & fileName & endingzeros & extensionName
                 Select Case extensionName
-                    Case ".tif"
-                        sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Tiff)
+                    Case ".tif", ".tiff"
+                        ' libgdiplus writes every frame of a multi-frame image to a TIFF; the copy holds this page only.
+                        Using pagecopy As Bitmap = sourceBitmap.Clone(New Rectangle(0, 0, sourceBitmap.Width, sourceBitmap.Height), sourceBitmap.PixelFormat)
+                            pagecopy.Save(targetFileName2, Imaging.ImageFormat.Tiff)
+                        End Using
                     Case ".bmp"
                         sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Bmp)
                     Case ".png"
@@ -343,8 +346,6 @@ Partial Public Class Form1
                         sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Gif)
                     Case ".jpg"
                         sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Jpeg)
-                    Case ".tiff"
-                        sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Tiff)
                     Case ".jpeg"
                         sourceBitmap.Save(targetFileName2, Imaging.ImageFormat.Jpeg)
                 End Select

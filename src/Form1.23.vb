@@ -340,6 +340,8 @@ Partial Public Class Form1
         Dim mystring As String
         Dim rotation As Single
         mystring = InputBox("Enter angle value between 1 ad 359", , , , )
+        ' Cancel returns an empty string, which CSng cannot convert.
+        If Not IsNumeric(mystring) Then Exit Sub
         rotation = CSng(mystring)
 
         ' Mod 90 = 0 also catches 0, 180, 270 and their negatives, so every right angle goes to

@@ -364,6 +364,8 @@ Partial Public Class Form1
                     mouseendtool()
                     PictureBox2.Refresh()
                     If rot <> 0 Then oddrotation(rot)
+                    ' oddrotation replaced img, so gt is tied to the rotated bitmap again.
+                    If rot <> 0 Then mouserebuildgt()
 
                 Case "colorpick"
                     ' colorpick reads PictureBox2.Image, so it takes display pixels, and it
@@ -617,7 +619,8 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' gt has to draw on the current img. Flooding and the crop replace img without renewing it.
+    ''' gt has to draw on the current img. Flooding, the crop and oddrotation replace img without
+    ''' renewing it.
     ''' </summary>
     Private Sub mouserebuildgt()
         Try

@@ -204,8 +204,7 @@ Partial Public Class Form1
                         ' The frame must be selected before its resolution is read, because each
                         ' TIFF page can have its own DPI.
                         imgx.SelectActiveFrame(oFDimension, p)
-                        resx = imgx.HorizontalResolution
-                        resy = imgx.VerticalResolution
+                        If imgx.HorizontalResolution > 0 Then resx = imgx.HorizontalResolution : resy = imgx.VerticalResolution
                         img = New Bitmap(imgx) 'copy imgx into Bitmap img
                         ' The source resolution is applied to the copy so the page keeps the DPI
                         ' of the frame.
@@ -213,8 +212,7 @@ Partial Public Class Form1
                     End If
                 Else
                     imgx.SelectActiveFrame(oFDimension, p)
-                    resx = imgx.HorizontalResolution
-                    resy = imgx.VerticalResolution
+                    If imgx.HorizontalResolution > 0 Then resx = imgx.HorizontalResolution : resy = imgx.VerticalResolution
                     img = New Bitmap(imgx) 'copy imgx into Bitmap img
                     img.SetResolution(resx, resy)
                 End If

@@ -41,9 +41,10 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
 
-        ' The recent-files list compares by this trimmed, lower-case form, so the same path typed
-        ' with different case matches one entry.
-        currentfile = sourcefile.Trim.ToLower
+        ' The recent-files list compares by this trimmed, lower-case form on Windows, so the same
+        ' path typed with different case matches one entry. Where file names differ by case (the
+        ' separator is not "\"), the case is kept, or the file could not be found again.
+        currentfile = If(IO.Path.DirectorySeparatorChar = "\"c, sourcefile.Trim.ToLower, sourcefile.Trim)
         displayscale = 1
         ' thumbs must hold at least 9999 elements, or Array.Clear throws here, outside any Try.
         Array.Clear(thumbs, 0, 9999)
@@ -168,8 +169,7 @@ Partial Public Class Form1
                 Else
                     imgx.SelectActiveFrame(oFDimension, 0)
                     sourcebits = Image.GetPixelFormatSize(imgx.PixelFormat)
-                    sngw = imgx.HorizontalResolution
-                    sngh = imgx.VerticalResolution
+                    If imgx.HorizontalResolution > 0 Then sngw = imgx.HorizontalResolution : sngh = imgx.VerticalResolution
                     ' The copy does not keep the source resolution, so it is set again from the
                     ' values read above.
                     img = New Bitmap(imgx)
@@ -180,8 +180,7 @@ Partial Public Class Form1
                 ' Repeats the GDI+ path so that a WPF failure at decode time still opens page 1.
                 imgx.SelectActiveFrame(oFDimension, 0)
                 sourcebits = Image.GetPixelFormatSize(imgx.PixelFormat)
-                sngw = imgx.HorizontalResolution
-                sngh = imgx.VerticalResolution
+                If imgx.HorizontalResolution > 0 Then sngw = imgx.HorizontalResolution : sngh = imgx.VerticalResolution
                 img = New Bitmap(imgx)
                 gt = Graphics.FromImage(img)
                 img.SetResolution(sngw, sngh)

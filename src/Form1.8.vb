@@ -941,7 +941,11 @@ Partial Public Class Form1
                 PrintDocument2.PrinterSettings.FromPage = 1
                 PrintDocument2.PrinterSettings.ToPage = 1
                 PrintDocument2.PrinterSettings.Copies = 1
-                PrintDocument2.PrinterSettings.PrintRange = PrintRange.CurrentPage
+                Try
+                    PrintDocument2.PrinterSettings.PrintRange = PrintRange.CurrentPage
+                Catch ex As ArgumentException
+                    ' Mono's PrinterSettings refuses CurrentPage; PrintPage prints the one page anyway.
+                End Try
 
                 PrintDialog2.AllowSomePages = False
 

@@ -172,11 +172,13 @@ Public Class FormBubble
             Try
                 frmMain.mCount_increase()
                 mImage(mCount) = New Bitmap(bm)
+                ' A new Bitmap does not take bm's 300 dpi: Windows gives it the screen's 96, Mono 0.
+                mImage(mCount).SetResolution(96.0F, 96.0F)
                 Application.DoEvents()
 
                 ' The bubble's size in inches is converted to the target image's dpi and then
-                ' divided by 1.5 and 2.5. For example, 440 px at 300 dpi on a 300 dpi image
-                ' becomes about 117 px.
+                ' divided by 1.5 and 2.5. For example, 440 px at 96 dpi on a 300 dpi image
+                ' becomes about 367 px.
                 Dim toolImageWidth As Integer = (((mImage(mCount).Width / mImage(mCount).HorizontalResolution) * img.HorizontalResolution) / 1.5)
                 Dim toolImageHeight As Integer = (((mImage(mCount).Height / mImage(mCount).VerticalResolution) * img.VerticalResolution) / 1.5)
 
@@ -211,6 +213,7 @@ Public Class FormBubble
         ElseIf tg = "edit" Then
             Try
                 mImage(currentitem) = New Bitmap(bm)
+                mImage(currentitem).SetResolution(96.0F, 96.0F)
 
                 Application.DoEvents()
 

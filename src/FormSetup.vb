@@ -9,6 +9,9 @@ Public Class FormSetup
     Private Sub FormSetup_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' intercept closing
         ' component-designer attached to button "Close" will set dialogresult and close form
+        ' Shown as a dialog (Setup makes a new one each time), it closes: Mono leaves the main
+        ' window disabled when a dialog is hidden instead of closed, and the program then cannot end.
+        If Modal Then Exit Sub
         Me.Hide() ' and hide
         ' The form is hidden instead of disposed, so every later Show reuses this instance. Load
         ' does not run again on those reshows, so the lists are filled only once.

@@ -236,7 +236,11 @@ Module ModuleSave
 
                     ImgOutPut.SaveAdd(ImgToMerge, ep)
                 Next i
-                ImgOutPut.SaveAdd(ep1)
+                ' libgdiplus has no SaveAdd; a single page is already whole after its Save.
+                Try
+                    ImgOutPut.SaveAdd(ep1)
+                Catch ex As NotImplementedException
+                End Try
                 ms.Dispose()
 
                 If Not ImgToMerge Is Nothing Then

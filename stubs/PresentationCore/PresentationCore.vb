@@ -205,14 +205,41 @@ Namespace System.Windows.Media.Imaging
     ''' <summary>
     ''' The callers read the stream back with New Bitmap(stream) and rely on it keeping the frame's
     ''' resolution, as WPF's BMP does under GDI+. libgdiplus reads no resolution from a BMP, so the
-    ''' frame is written losslessly as PNG, which keeps it.
+    ''' frame is written losslessly as PNG. libgdiplus writes no pHYs chunk into a PNG but reads
+    ''' one, so the resolution is added after the IHDR chunk (the first 33 bytes).
     ''' </summary>
     Public NotInheritable Class BmpBitmapEncoder
         Inherits BitmapEncoder
 
         Friend Overrides Sub Write(ByVal page As Bitmap, ByVal stream As Stream)
-            page.Save(stream, ImageFormat.Png)
+            Dim png As New MemoryStream
+            page.Save(png, ImageFormat.Png)
+            Dim b As Byte() = png.ToArray()
+            stream.Write(b, 0, 33)
+            If page.HorizontalResolution > 0 AndAlso page.VerticalResolution > 0 Then
+                ' pHYs: pixels per metre across and down, unit 1 (metre), big-endian, then its CRC.
+                Dim chunk As New List(Of Byte)(Text.Encoding.ASCII.GetBytes("pHYs"))
+                For Each dpi As Single In {page.HorizontalResolution, page.VerticalResolution}
+                    chunk.AddRange(BigEndian(CUInt(Math.Round(dpi / 0.0254))))
+                Next
+                chunk.Add(1)
+                Dim crc As UInteger = &HFFFFFFFFUI
+                For Each x As Byte In chunk
+                    crc = crc Xor x
+                    For k As Integer = 1 To 8
+                        crc = If((crc And 1UI) = 1UI, (crc >> 1) Xor &HEDB88320UI, crc >> 1)
+                    Next
+                Next
+                chunk.InsertRange(0, BigEndian(9UI))
+                chunk.AddRange(BigEndian(Not crc))
+                stream.Write(chunk.ToArray(), 0, chunk.Count)
+            End If
+            stream.Write(b, 33, b.Length - 33)
         End Sub
+
+        Private Shared Function BigEndian(ByVal v As UInteger) As Byte()
+            Return {CByte(v >> 24), CByte((v >> 16) And 255UI), CByte((v >> 8) And 255UI), CByte(v And 255UI)}
+        End Function
 
     End Class
 

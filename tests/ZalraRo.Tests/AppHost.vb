@@ -113,18 +113,26 @@ Public Class AppDriver
         End Get
     End Property
 
+    ''' <summary>A step that waits over two minutes has met a dialog that no answer closes: the open
+    ''' dialogs are closed so that the program goes on, and the test fails naming them.</summary>
     Public Function Run(ByVal steps As Action) As String
         Dim failure As String = ""
-        frmMain.Invoke(New Action(Sub()
-                                      Try
-                                          steps()
-                                      Catch ex As Exception
-                                          failure = ex.ToString()
-                                      Finally
-                                          Dialogs.Clear()
-                                      End Try
-                                  End Sub))
-        Return failure
+        Dim running = frmMain.BeginInvoke(New Action(Sub()
+                                                         Try
+                                                             steps()
+                                                         Catch ex As Exception
+                                                             failure = ex.ToString()
+                                                         Finally
+                                                             Dialogs.Clear()
+                                                         End Try
+                                                     End Sub))
+        If running.AsyncWaitHandle.WaitOne(120000) Then Return failure
+        Dim left As String = ""
+        Do Until running.IsCompleted
+            frmMain.BeginInvoke(New Action(Sub() left &= Dialogs.CloseOpenDialogs()))
+            running.AsyncWaitHandle.WaitOne(3000)
+        Loop
+        Return "timed out with these dialogs open: " & left & vbLf & failure
     End Function
 
     Public Overrides Function InitializeLifetimeService() As Object
@@ -170,6 +178,17 @@ Public Module Dialogs
             Next
         Next
     End Sub
+
+    Public Function CloseOpenDialogs() As String
+        Dim names As String = ""
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.Visible AndAlso f.Modal Then
+                names &= f.GetType.Name & " """ & f.Text & """ "
+                f.Close()
+            End If
+        Next
+        Return names
+    End Function
 
     ''' <summary>Sets a form's Tag and closes it, as its own buttons do.</summary>
     Public Function Tagged(ByVal tag As String) As Action(Of Form)
