@@ -486,6 +486,9 @@ Partial Public Class Form1
 
 
         Try
+            ' libgdiplus cannot turn or mirror a bitmap that a Graphics (gt) was made from: the
+            ' mirror is lost and a 24-bit turn aborts the process. A copy turns correctly.
+            img = CType(img.Clone, Bitmap)
 
             If r = 90 Then
                 img.RotateFlip(RotateFlipType.Rotate90FlipNone)

@@ -190,6 +190,31 @@ Public Module Dialogs
         Return names
     End Function
 
+    ''' <summary>A control and everything inside it (Mono's dialogs name few of their controls).</summary>
+    Public Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>Clicks the button that carries this text (message boxes name no buttons).</summary>
+    Public Function Press(ByVal text As String) As Action(Of Form)
+        Return Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
+    End Function
+
+    ''' <summary>Answers Mono's file dialog: types the name into its file name box and clicks Open or
+    ''' Save. It first lets the dialog finish the thumbnails of the folder's images: Mono's dialog
+    ''' deadlocks when it closes while it still makes them.</summary>
+    Public Function ChooseFile(ByVal file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim until As Date = Now.AddSeconds(2)
+                   Do While Now < until
+                       Application.DoEvents()
+                       Threading.Thread.Sleep(20)
+                   Loop
+                   AllControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>Sets a form's Tag and closes it, as its own buttons do.</summary>
     Public Function Tagged(ByVal tag As String) As Action(Of Form)
         Return Sub(f)

@@ -25,10 +25,6 @@ Public Class MarkupMenuTests
         Application.DoEvents()
     End Sub
 
-    Shared Function Controls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Controls(x)))
-    End Function
-
     ''' <summary>Types text into a dialog's TextBox1 and clicks its OK button (found by name).</summary>
     Shared Function TypeAndOK(ByVal text As String, ByVal ok As String) As Action(Of Form)
         Return Sub(f)
@@ -37,19 +33,11 @@ Public Class MarkupMenuTests
                End Sub
     End Function
 
-    ''' <summary>Picks a file in the open-file dialog: its name typed into the file name box, then Open.</summary>
-    Shared Function ChooseFile(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   Controls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                   Controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-               End Sub
-    End Function
-
     ''' <summary>Picks a colour in the colour dialog and clicks OK.</summary>
     Shared Function ChooseColor(ByVal clr As Color) As Action(Of Form)
         Return Sub(f)
                    frmMain.ColorDialog1.Color = clr
-                   Controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                   AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
                End Sub
     End Function
 

@@ -37,11 +37,6 @@ Public Class OpenAndViewTests
                End Sub
     End Function
 
-    ''' <summary>A control and everything inside it.</summary>
-    Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
     Shared Sub ClickMouse(ByVal c As Control)
         Raise(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
@@ -57,12 +52,7 @@ Public Class OpenAndViewTests
         Pages.Save(d & "c.png", Numbered(3))
         Pages.Save(d & "d.jpg", Numbered(4))
         Pages.Open(a)
-        ' Mono's file dialog is a Form titled as the program sets it; its file name box is the
-        ' editable combo box.
-        Dialogs.Answer("Open File", Sub(f)
-                                        AllControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = b
-                                        AllControls(f).OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = "Open").PerformClick()
-                                    End Sub)
+        Dialogs.Answer("Open File", ChooseFile(b))
         frmMain.OpenToolStripMenuItem.PerformClick()
         Assert.Contains("Open File", Dialogs.Seen)
         Assert.Equal(220, img.Width)

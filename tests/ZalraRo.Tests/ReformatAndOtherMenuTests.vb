@@ -7,8 +7,8 @@ Imports System.Reflection
 <Collection("App")>
 Public Class ReformatAndOtherMenuTests
 
-    ''' <summary>Opens a new 400 x 300 test page (black bar over x 50-149, y 37-73). PNG, since
-    ''' the program cannot reopen a single-page TIFF that libgdiplus writes; its dpi reads as 96.</summary>
+    ''' <summary>Opens a new 400 x 300 test page (black bar over x 50-149, y 37-73) saved as PNG
+    ''' (opening a single-page TIFF written by libgdiplus ended the test process here).</summary>
     Shared Sub OpenPage(ByVal name As String)
         Pages.Open(Pages.Save(name, Pages.Page(400, 300)))
     End Sub
@@ -35,28 +35,11 @@ Public Class ReformatAndOtherMenuTests
         Return img.GetPixel(x, y).GetBrightness < 0.5
     End Function
 
-    Shared Function Controls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(Controls(k)))
-    End Function
-
     ''' <summary>Types text into an input box and clicks its button (OK or Cancel).</summary>
     Shared Function Typed(ByVal text As String, Optional ByVal button As String = "OK") As Action(Of Form)
         Return Sub(f)
-                   Controls(f).OfType(Of TextBox).First.Text = text
+                   AllControls(f).OfType(Of TextBox).First.Text = text
                    Press(button)(f)
-               End Sub
-    End Function
-
-    ''' <summary>Clicks the dialog's button that carries this text (message boxes name no buttons).</summary>
-    Shared Function Press(ByVal text As String) As Action(Of Form)
-        Return Sub(f) Controls(f).OfType(Of Button).First(Function(b) b.Text = text).PerformClick()
-    End Function
-
-    ''' <summary>Enters a file name in a file dialog and clicks Open or Save.</summary>
-    Shared Function FileNamed(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   Controls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                   Controls(f).OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                End Sub
     End Function
 
@@ -77,19 +60,30 @@ Public Class ReformatAndOtherMenuTests
                      Tuple.Create(frmMain.UpsideToolStripMenuItem, New Point(339, 259), New Size(400, 300)),
                      Tuple.Create(frmMain.FlipHorizontalToolStripMenuItem, New Point(339, 40), New Size(400, 300)),
                      Tuple.Create(frmMain.FlipVerticalToolStripMenuItem, New Point(60, 259), New Size(400, 300))}
-        For Each c In cases
-            OpenPage("rotate.png")
-            Dim before As Integer = Versions.Length
-            Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
-            Reformat(c.Item1)
-            Assert.Equal(c.Item3, img.Size)
-            Assert.True(Dark(c.Item2.X, c.Item2.Y), c.Item1.Text)
-            Assert.False(Dark(60, 40), c.Item1.Text)
-            Assert.True(Versions.Length > before)
-            Using saved = Newest()
-                Assert.Equal(c.Item3, saved.Size)
-            End Using
+        For Each file In {"rotate.png"}
+            For Each c In cases
+                Pages.Open(Pages.Save(file, Pages.Page(400, 300)))
+                Dim before As Integer = Versions.Length
+                Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+                Reformat(c.Item1)
+                Assert.Equal(c.Item3, img.Size)
+                Assert.True(Dark(c.Item2.X, c.Item2.Y), file & " " & c.Item1.Text)
+                Assert.False(Dark(60, 40), file & " " & c.Item1.Text)
+                Assert.True(Versions.Length > before)
+                Using saved = Newest()
+                    Assert.Equal(c.Item3, saved.Size)
+                End Using
+            Next
         Next
+        ' Pages open as 32-bit here; Monochrome leaves a 24-bit page, which turns as well.
+        OpenPage("rotate.png")
+        Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+        Reformat(frmMain.MonoToolStripMenuItem)
+        Assert.Equal(24, Image.GetPixelFormatSize(img.PixelFormat))
+        Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+        Reformat(frmMain.ClockwiseToolStripMenuItem)
+        Assert.Equal(New Size(300, 400), img.Size)
+        Assert.True(Dark(259, 60))
         ' Undo puts the page back and saves nothing.
         OpenPage("rotate.png")
         Dim count As Integer = Versions.Length
@@ -245,7 +239,7 @@ Public Class ReformatAndOtherMenuTests
         End Using
         Dim stampfile = Pages.Save("stamp.png", stamp)
         ' Markup > Image > From file puts the stamp at (300, 40) as a pending markup.
-        Dialogs.Answer("Open", FileNamed(stampfile))
+        Dialogs.Answer("Open", ChooseFile(stampfile))
         frmMain.ButtonmenuMarkup.PerformClick()
         frmMain.ContextMenuStripMarkup.Close()
         frmMain.FromFileToolStripMenuItem.PerformClick()
@@ -377,8 +371,8 @@ Public Class ReformatAndOtherMenuTests
     Shared Sub Temporary_folders_opens_a_browser_on_the_temp_folder_steps()
         Dim shown As String = ""
         Dialogs.Answer("Open", Sub(f)
-                                   shown = Controls(f).First(Function(c) c.GetType.Name = "DirComboBox").Text
-                                   Controls(f).OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
+                                   shown = AllControls(f).First(Function(c) c.GetType.Name = "DirComboBox").Text
+                                   AllControls(f).OfType(Of Button).First(Function(b) b.Text = "Cancel").PerformClick()
                                End Sub)
         frmMain.OpenTemporaryFolders.PerformClick()
         Assert.Equal(Path.GetFileName(tempfolder), shown)

@@ -18,31 +18,6 @@ Public Class SaveAndPrintTests
         Return dir
     End Function
 
-    ''' <summary>Answers Mono's file dialog: types the name into its file name box and clicks its
-    ''' Open or Save button. It first lets the dialog finish the thumbnails of the folder's images:
-    ''' Mono's dialog deadlocks when it closes while it still makes them.</summary>
-    Shared Function FileDialogAnswer(ByVal file As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim until As Date = Now.AddSeconds(1.5)
-                   Do While Now < until
-                       Application.DoEvents()
-                       Threading.Thread.Sleep(20)
-                   Loop
-                   f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-               End Sub
-    End Function
-
-    ''' <summary>Clicks a button by its text, for forms whose buttons have no names (message boxes,
-    ''' Mono's print dialog).</summary>
-    Shared Function Press(ByVal text As String) As Action(Of Form)
-        Return Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
-    End Function
-
-    Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(AllControls(k)))
-    End Function
-
     ''' <summary>Answers Mono's print dialog with OK, after choosing the page range from-to when
     ''' from is above 0.</summary>
     Shared Function PrintOK(Optional ByVal from As Integer = 0, Optional ByVal [to] As Integer = 0) As Action(Of Form)
@@ -132,7 +107,7 @@ Public Class SaveAndPrintTests
         For Each kv In {Tuple.Create("out.png", ImageFormat.Png), Tuple.Create("out.bmp", ImageFormat.Bmp),
                         Tuple.Create("out.gif", ImageFormat.Gif), Tuple.Create("out.tif", ImageFormat.Tiff)}
             Dim target As String = Path.Combine(dir, kv.Item1)
-            Dialogs.Answer("Save As", FileDialogAnswer(target))
+            Dialogs.Answer("Save As", ChooseFile(target))
             frmMain.SaveToolStrip.PerformClick()
             AssertPage(target, kv.Item2, 320, 240)
         Next
@@ -148,7 +123,7 @@ Public Class SaveAndPrintTests
         JPEGnoshowagain = 0
         Pages.Open(Made(dir, "photo.png", Pages.Page(320, 240)))
         For Each q In {100, 50}
-            Dialogs.Answer("Save As", FileDialogAnswer(Path.Combine(dir, "q" & q & ".jpg")))
+            Dialogs.Answer("Save As", ChooseFile(Path.Combine(dir, "q" & q & ".jpg")))
             Dialogs.Answer("FormJPEG", Sub(f)
                                            CType(f, FormJPEG).ComboBoxJPEG.SelectedItem = q
                                            Press("OK")(f)
@@ -158,7 +133,7 @@ Public Class SaveAndPrintTests
         Next
         Assert.True(New FileInfo(Path.Combine(dir, "q50.jpg")).Length < New FileInfo(Path.Combine(dir, "q100.jpg")).Length)
         ' Close on FormJPEG writes nothing.
-        Dialogs.Answer("Save As", FileDialogAnswer(Path.Combine(dir, "closed.jpg")))
+        Dialogs.Answer("Save As", ChooseFile(Path.Combine(dir, "closed.jpg")))
         Dialogs.Answer("FormJPEG", Press("Close"))
         frmMain.SaveToolStrip.PerformClick()
         Assert.False(File.Exists(Path.Combine(dir, "closed.jpg")))
@@ -177,23 +152,23 @@ Public Class SaveAndPrintTests
         Pages.Open(Made(dir, "new.png", Pages.Page(320, 240)))
 
         ' PNG: No keeps the old file (and the program says it was not saved), Yes replaces it.
-        Dialogs.Answer("Save As", FileDialogAnswer(png))
+        Dialogs.Answer("Save As", ChooseFile(png))
         Dialogs.Answer("Save", Press("No"))
         Dialogs.Answer("Save", Press("OK"))
         frmMain.SaveToolStrip.PerformClick()
         AssertPage(png, ImageFormat.Png, 50, 50)
-        Dialogs.Answer("Save As", FileDialogAnswer(png))
+        Dialogs.Answer("Save As", ChooseFile(png))
         Dialogs.Answer("Save", Press("Yes"))
         frmMain.SaveToolStrip.PerformClick()
         AssertPage(png, ImageFormat.Png, 320, 240)
 
         ' TIFF: FormSave offers Append / Overwrite / Cancel.
-        Dialogs.Answer("Save As", FileDialogAnswer(tif))
+        Dialogs.Answer("Save As", ChooseFile(tif))
         Dialogs.Answer("FormSave", Press("Cancel"))
         Dialogs.Answer("Save", Press("OK"))
         frmMain.SaveToolStrip.PerformClick()
         AssertPage(tif, ImageFormat.Tiff, 50, 50)
-        Dialogs.Answer("Save As", FileDialogAnswer(tif))
+        Dialogs.Answer("Save As", ChooseFile(tif))
         Dialogs.Answer("FormSave", Press("Overwrite"))
         frmMain.SaveToolStrip.PerformClick()
         AssertPage(tif, ImageFormat.Tiff, 320, 240)
@@ -201,7 +176,7 @@ Public Class SaveAndPrintTests
         ' Overwriting the open file itself is warned about ("Alert").
         Dim open As String = ThreePages(dir)
         Pages.Open(open)
-        Dialogs.Answer("Save As", FileDialogAnswer(open))
+        Dialogs.Answer("Save As", ChooseFile(open))
         Dialogs.Answer("FormSaveMain", Press("Save current page"))
         Dialogs.Answer("FormSave", Press("Overwrite"))
         Dialogs.Answer("Alert", Press("No"))
@@ -223,7 +198,7 @@ Public Class SaveAndPrintTests
         frmMain.openpage(1, False)
         ' PNG holds one page: only "Save current page" is offered.
         Dim offered As Boolean = True
-        Dialogs.Answer("Save As", FileDialogAnswer(Path.Combine(dir, "current.png")))
+        Dialogs.Answer("Save As", ChooseFile(Path.Combine(dir, "current.png")))
         Dialogs.Answer("FormSaveMain", Sub(f)
                                            offered = CType(f, FormSaveMain).ButtonSaveAll.Enabled
                                            Press("Save current page")(f)
@@ -235,7 +210,7 @@ Public Class SaveAndPrintTests
         ' A typed range: "E" is the last page, "EE" the one before.
         For Each spec In {Tuple.Create("E", 300, 300), Tuple.Create("EE", 200, 600), Tuple.Create("1", 400, 300)}
             Dim target As String = Path.Combine(dir, "page-" & spec.Item1 & ".tif")
-            Dialogs.Answer("Save As", FileDialogAnswer(target))
+            Dialogs.Answer("Save As", ChooseFile(target))
             Dialogs.Answer("FormSaveMain", Sub(f)
                                                Press("Specify page ranges")(f)
                                                CType(f, FormSaveMain).TextBox1.Text = spec.Item1
@@ -302,8 +277,8 @@ Public Class SaveAndPrintTests
         Dim dir As String = Fresh("split")
         Dim source As String = ThreePages(dir)
         For Each ext In {".png", ".tif"}
-            Dialogs.Answer("Open", FileDialogAnswer(source))
-            Dialogs.Answer("Save As", FileDialogAnswer(Path.Combine(dir, "part0001" & ext)))
+            Dialogs.Answer("Open", ChooseFile(source))
+            Dialogs.Answer("Save As", ChooseFile(Path.Combine(dir, "part0001" & ext)))
             frmMain.SplitImageToolStripMenu.PerformClick()
             Dim fmt As ImageFormat = If(ext = ".png", ImageFormat.Png, ImageFormat.Tiff)
             AssertPage(Path.Combine(dir, "part0001" & ext), fmt, 400, 300)
