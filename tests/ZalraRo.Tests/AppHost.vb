@@ -119,6 +119,7 @@ Public Class AppDriver
         Dim failure As String = ""
         Dim running = frmMain.BeginInvoke(New Action(Sub()
                                                          Try
+                                                             Dialogs.Seen.Clear()
                                                              steps()
                                                          Catch ex As Exception
                                                              failure = ex.ToString()
