@@ -41,6 +41,24 @@ Public Class OpenAndViewTests
         Raise(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
 
+    ''' <summary>XPS pages need WPF's renderer, which Mono lacks (no stand-in replaces it): opening
+    ''' one ends in the program's own message, and the open page stays.</summary>
+    <Fact>
+    Public Sub Opening_an_xps_file_ends_in_the_programs_message()
+        AppHost.Run(AddressOf Opening_an_xps_file_ends_in_the_programs_message_steps)
+    End Sub
+    Shared Sub Opening_an_xps_file_ends_in_the_programs_message_steps()
+        Dim png = Pages.Save(Subfolder("xps") & "a.png", Numbered(1))
+        Pages.Open(png)
+        Dim xps As String = Path.Combine(Path.GetDirectoryName(png), "doc.xps")
+        IO.File.WriteAllBytes(xps, New Byte() {80, 75, 3, 4})
+        Dialogs.Answer("Open File", ChooseFile(xps))
+        Dialogs.Answer("Error", Press("OK"))
+        frmMain.OpenToolStripMenuItem.PerformClick()
+        Assert.Equal({"Open File", "Error"}, Dialogs.Seen.ToArray())
+        Assert.Equal(png, currentfile)
+    End Sub
+
     <Fact>
     Public Sub File_Open_dialog_then_next_and_prior_file()
         AppHost.Run(AddressOf File_Open_dialog_then_next_and_prior_file_steps)
