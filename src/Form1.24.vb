@@ -20,50 +20,14 @@ Partial Public Class Form1
     Public Sub invert()
         Try
             Me.PictureBox2.Cursor = Cursors.WaitCursor
-            ' The resolution is read before img is replaced and put back on the new bitmap.
-            Dim hres As Single = img.HorizontalResolution
-            Dim vres As Single = img.VerticalResolution
-
-            Dim bmap As Bitmap = CType(img.Clone(), Bitmap)
-            ' Locked as 32bpp ARGB: 4 bytes per pixel in B, G, R, A order. Each row is copied
-            ' into a buffer, changed there and copied back.
-            Dim bmData As BitmapData = bmap.LockBits(New Rectangle(0, 0, bmap.Width, bmap.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
-            Dim rowlen As Integer = bmap.Width * 4
-            Dim row(rowlen - 1) As Byte
-            For y = 0 To bmap.Height - 1
-                Dim rowptr As New IntPtr(bmData.Scan0.ToInt64() + CLng(y) * bmData.Stride)
-                Marshal.Copy(rowptr, row, 0, rowlen)
-                For i = 0 To rowlen - 1 Step 4
-                    row(i) = 255 - row(i)
-                    row(i + 1) = 255 - row(i + 1)
-                    row(i + 2) = 255 - row(i + 2)
-                Next
-                Marshal.Copy(row, 0, rowptr, rowlen)
+            Dim table(255) As Byte
+            For c As Integer = 0 To 255
+                table(c) = CByte(255 - c)
             Next
-            ' Bits must be unlocked before the bitmap is used as the page.
-            bmap.UnlockBits(bmData)
-
-            Dim oldimg As Bitmap = img
-            img = bmap
-            img.SetResolution(hres, vres)
-            ' gt drew on the old img, so it is rebuilt on the replacement.
-            If gt IsNot Nothing Then gt.Dispose()
-            gt = Graphics.FromImage(img)
-            oldimg.Dispose()
-
-            frmMain.displaynew("")
-            Application.DoEvents()
-            frmKeep = New FormKeep
-            frmKeep.Left = Me.Left + 200
-            frmKeep.Top = Me.Top + 200
-            frmKeep.ShowDialog()
-            ' Only "accept" writes the edited page. "undo" reverts to the backup taken in
-            ' startfilemodification.
-            If frmKeep.Tag = "accept" Then
-                frmMain.savetemppage()
-            ElseIf frmKeep.Tag = "undo" Then
-                frmMain.restore(0)
-            End If
+            Dim bmap As Bitmap = CType(img.Clone(), Bitmap)
+            applytable(bmap, table)
+            replaceimg(bmap)
+            keepfilter(outputbits)
             Me.PictureBox2.Cursor = Cursors.Default
         Catch ex As Exception
             Me.PictureBox2.Cursor = Cursors.Default
@@ -94,8 +58,6 @@ Partial Public Class Form1
                 lutb(l) = CByte(clr.B + (255 - clr.B) * l \ 255)
             Next
 
-            Dim hres As Single = img.HorizontalResolution
-            Dim vres As Single = img.VerticalResolution
             Dim bmap As Bitmap = CType(img.Clone(), Bitmap)
             Dim bmData As BitmapData = bmap.LockBits(New Rectangle(0, 0, bmap.Width, bmap.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
             Dim rowlen As Integer = bmap.Width * 4
@@ -114,13 +76,7 @@ Partial Public Class Form1
                 Marshal.Copy(row, 0, rowptr, rowlen)
             Next
             bmap.UnlockBits(bmData)
-
-            Dim oldimg As Bitmap = img
-            img = bmap
-            img.SetResolution(hres, vres)
-            If gt IsNot Nothing Then gt.Dispose()
-            gt = Graphics.FromImage(img)
-            oldimg.Dispose()
+            replaceimg(bmap)
             Me.PictureBox2.Cursor = Cursors.Default
         Catch ex As Exception
             Me.PictureBox2.Cursor = Cursors.Default

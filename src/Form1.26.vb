@@ -829,19 +829,7 @@ Partial Public Class Form1
             frmMain.reporterror("E604", "Color flooding failed")
             Exit Sub
         End If
-        Application.DoEvents()
-        frmMain.displaynew("")
-        Application.DoEvents()
-        frmKeep = New FormKeep
-        frmKeep.Left = Me.Left + 200
-        frmKeep.Top = Me.Top + 200
-        frmKeep.ShowDialog()
-        If frmKeep.Tag = "accept" Then
-            frmMain.savetemppage()
-        ElseIf frmKeep.Tag = "undo" Then
-            outputbits = op
-            frmMain.restore(0)
-        End If
+        keepfilter(op)
     End Sub
 
     ''' <summary>
