@@ -201,6 +201,14 @@ Public Module Dialogs
         Return Sub(f) AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Function
 
+    ''' <summary>Types text into a dialog's text box (an input box) and clicks its button.</summary>
+    Public Function Typed(ByVal text As String, Optional ByVal button As String = "OK") As Action(Of Form)
+        Return Sub(f)
+                   AllControls(f).OfType(Of TextBox).First.Text = text
+                   Press(button)(f)
+               End Sub
+    End Function
+
     ''' <summary>Answers Mono's file dialog: types the name into its file name box and clicks Open or
     ''' Save. It first lets the dialog finish the thumbnails of the folder's images: Mono's dialog
     ''' deadlocks when it closes while it still makes them.</summary>

@@ -27,34 +27,6 @@ Public Class FormsAndRoutinesTests
         Assert.Equal(0, mCount)
     End Sub
 
-    ''' <summary>Opens a menu as its button does (its Opening handler sets the items up), then
-    ''' picks the item.</summary>
-    Shared Sub Pick(ByVal button As Button, ByVal menu As ContextMenuStrip, ByVal item As ToolStripItem)
-        button.PerformClick()
-        Application.DoEvents()
-        menu.Close()
-        item.PerformClick()
-        Application.DoEvents()
-    End Sub
-
-    Shared Sub Reformat(ByVal item As ToolStripItem)
-        Pick(frmMain.ButtonMenuProcess, frmMain.ContextMenuStripModify, item)
-    End Sub
-
-    Shared Sub Markup(ByVal item As ToolStripItem)
-        Pick(frmMain.ButtonmenuMarkup, frmMain.ContextMenuStripMarkup, item)
-    End Sub
-
-    ''' <summary>Clicks the button whose caption (without its mnemonic) is text: message boxes and
-    ''' Mono's common dialogs name none of theirs.</summary>
-    Shared Function ClickText(ByVal text As String) As Action(Of Form)
-        Return Sub(f) Buttons(f).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
-    End Function
-
-    Shared Function Buttons(ByVal c As Control) As IEnumerable(Of Button)
-        Return c.Controls.OfType(Of Button).Concat(c.Controls.Cast(Of Control).SelectMany(AddressOf Buttons))
-    End Function
-
     ''' <summary>Page version n of the first page, as savetemppage wrote it (read without locking).</summary>
     Shared Function Version(ByVal n As Integer) As Bitmap
         Dim file As String = tempfolderpages & "100001_" & n & ".tif"
@@ -132,7 +104,7 @@ Public Class FormsAndRoutinesTests
     End Sub
     Shared Sub Make_transparent_steps()
         OpenPage("transparent.png")
-        Dialogs.Answer("Transparency", ClickText("Yes"))
+        Dialogs.Answer("Transparency", Press("Yes"))
         Dialogs.Answer("FormDarken", Stepped(1, "ButtonOK"))
         Reformat(frmMain.TransparencyToolStripMenuItem)
         ' Step 1 is 90%: alpha 230, previewed on the tile pattern, which goes away on exit.
@@ -367,7 +339,7 @@ Public Class FormsAndRoutinesTests
 
         ' Colorize: black takes the chosen colour, white stays white.
         frmMain.ColorDialog1.Color = Color.Red
-        Dialogs.Answer("DialogForm", ClickText("OK"))
+        Dialogs.Answer("DialogForm", Press("OK"))
         Dialogs.Answer("FormKeep", Dialogs.Tagged("accept"))
         Reformat(frmMain.ColorizeToolStripMenuItem)
         Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb, img.GetPixel(10, 10).ToArgb)

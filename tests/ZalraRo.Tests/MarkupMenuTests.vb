@@ -10,21 +10,6 @@ Public Class MarkupMenuTests
         Assert.Equal(0, mCount)
     End Sub
 
-    ''' <summary>Opens the Markup menu (its Opening handler runs initiatemarkup), closes it and clicks the item.</summary>
-    Shared Sub Markup(ByVal item As ToolStripItem)
-        frmMain.ButtonmenuMarkup.PerformClick()
-        frmMain.ContextMenuStripMarkup.Close()
-        item.PerformClick()
-        Application.DoEvents()
-    End Sub
-
-    Shared Sub Undo(ByVal item As ToolStripItem)
-        frmMain.ButtonMenuUndo.PerformClick()
-        frmMain.ContextMenuStripUndo.Close()
-        item.PerformClick()
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Types text into a dialog's TextBox1 and clicks its OK button (found by name).</summary>
     Shared Function TypeAndOK(ByVal text As String, ByVal ok As String) As Action(Of Form)
         Return Sub(f)
@@ -241,11 +226,11 @@ Public Class MarkupMenuTests
         Assert.Equal(2, mCount)
         Assert.Equal("two", mText(2))
         ' The Undo menu's Delete last and Delete all destroy them.
-        Undo(frmMain.Deletelastobject)
+        Pick(frmMain.ButtonMenuUndo, frmMain.ContextMenuStripUndo, frmMain.Deletelastobject)
         Assert.Equal(1, mCount)
         AddText("again")
         frmtextinput.ButtonClose.PerformClick()
-        Undo(frmMain.DeleteAllObjects)
+        Pick(frmMain.ButtonMenuUndo, frmMain.ContextMenuStripUndo, frmMain.DeleteAllObjects)
         Assert.Equal(0, mCount)
         Assert.False(mvalidate(1))
         Assert.Equal("", mText(1))
@@ -263,7 +248,7 @@ Public Class MarkupMenuTests
         Dim area As New Rectangle(200, 126, 146, 28)
         Assert.True(Marked(img, area) > 50)
         Dialogs.Answer("Restore image", Sub(f) CType(f, Form).DialogResult = DialogResult.Yes)
-        Undo(frmMain.RestorePage)
+        Pick(frmMain.ButtonMenuUndo, frmMain.ContextMenuStripUndo, frmMain.RestorePage)
         Assert.Contains("Restore image", Dialogs.Seen)
         Assert.Equal(0, Marked(img, area))
         Assert.True(File.Exists(tempfolderpages & "100001_3.tif"), "the restored page is saved as the next version")

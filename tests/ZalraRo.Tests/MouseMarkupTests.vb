@@ -62,14 +62,6 @@ Public Class MouseMarkupTests
         Raise(h, "Up", New Point(4, 4))
     End Sub
 
-    ''' <summary>Opens the Markup menu as its button does, then clicks the tool's item.</summary>
-    Shared Sub Tool(ByVal item As ToolStripMenuItem)
-        frmMain.ButtonmenuMarkup.PerformClick()
-        item.PerformClick()
-        frmMain.ContextMenuStripMarkup.Close()
-        Application.DoEvents()
-    End Sub
-
     Shared Function Bounds(ByVal i As Integer) As RectangleF
         Return mPaths(i).GetBounds()
     End Function
@@ -92,7 +84,7 @@ Public Class MouseMarkupTests
         Dim kinds() As String = {"highlight", "redact", "outline", "outline", "outline"}
         Dim shapes() As Integer = {0, 0, 0, 2, 1}
         For i As Integer = 0 To tools.Length - 1
-            Tool(tools(i))
+            Markup(tools(i))
             Dim y As Integer = 1400 + 440 * i
             Drag(1800, y, 2600, y + 300)
             Assert.Equal(i + 1, mCount)
@@ -112,20 +104,20 @@ Public Class MouseMarkupTests
     Shared Sub Line_tools_steps()
         FreshPage()
         ' Redact › Line method: a band 15 pixels per 100 dpi wide around the line.
-        Tool(frmMain.LineMethodToolStripMenuItem)
+        Markup(frmMain.LineMethodToolStripMenuItem)
         Drag(600, 2000, 2600, 2000)
         Assert.Equal("redact", mOptions(mCount))
         Dim w As Single = 15 * img.HorizontalResolution / 100
         Near(New RectangleF(600, 2000 - w / 2, 2000, w), Bounds(mCount))
 
-        Tool(frmMain.Drawlines)
+        Markup(frmMain.Drawlines)
         Drag(600, 2400, 2600, 2800)
         Assert.Equal(2, mCount)
         Assert.Equal("line", mOptions(mCount))
         Near(New RectangleF(600, 2400, 2000, 400), Bounds(mCount))
 
         ' An arrow points from the press to the release and ends the tool.
-        Tool(frmMain.DrawArrow)
+        Markup(frmMain.DrawArrow)
         Drag(600, 3000, 1400, 3400)
         Assert.Equal(3, mCount)
         Assert.Equal("outline", mOptions(mCount))
@@ -141,7 +133,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Text_steps()
         FreshPage()
-        Tool(frmMain.TextToolStripMenuItem)
+        Markup(frmMain.TextToolStripMenuItem)
         frmtextinput.TextBox1.Text = "Mouse note"
         Click(600, 3000)
         Assert.Equal(1, mCount)
@@ -168,7 +160,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Freehand_steps()
         FreshPage()
-        Tool(frmMain.DrawFreehand)
+        Markup(frmMain.DrawFreehand)
         Raise(frmMain.PictureBox2, "Down", Shown(1800, 3000))
         For i As Integer = 1 To 30
             Raise(frmMain.PictureBox2, "Move", Shown(1800 + i * 30, CSng(3000 + 200 * Math.Sin(i / 5.0))))
@@ -190,7 +182,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Path_steps()
         FreshPage()
-        Tool(frmMain.DrawIrregular)
+        Markup(frmMain.DrawIrregular)
         Click(2000, 3200)
         Click(2600, 3200)
         Click(2600, 3800)
@@ -212,7 +204,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Select_steps()
         FreshPage()
-        Tool(frmMain.DrawRectangle)
+        Markup(frmMain.DrawRectangle)
         Drag(1800, 1600, 2600, 2000)
         frmMain.clearscreen()
         Assert.Equal(0, currentitem)
@@ -238,7 +230,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Resize_steps()
         FreshPage()
-        Tool(frmMain.DrawRectangle)
+        Markup(frmMain.DrawRectangle)
         Drag(1800, 1600, 2600, 2000)
         frmMain.clearscreen()
         Click(1804, 1800)
@@ -247,7 +239,7 @@ Public Class MouseMarkupTests
         Near(New RectangleF(1800, 1600, 800 + 40 * Ratio(), 400 + 20 * Ratio()), Bounds(1))
 
         ' Clip and move makes an image item from the outlined area; its handle keeps the aspect.
-        Tool(frmMain.ToolStripMenuItem2)
+        Markup(frmMain.ToolStripMenuItem2)
         Drag(400, 2400, 1200, 2800)
         Assert.Equal("image", mOptions(2))
         frmMain.clearscreen()
@@ -265,7 +257,7 @@ Public Class MouseMarkupTests
     End Sub
     Shared Sub Corner_steps()
         FreshPage()
-        Tool(frmMain.Drawlines)
+        Markup(frmMain.Drawlines)
         Drag(800, 2400, 2400, 3200)
         frmMain.clearscreen()
         Click(1600, 2800)
@@ -350,10 +342,10 @@ Public Class MouseMarkupTests
     Shared Sub Burn_steps()
         FreshPage()
         Assert.Equal(Color.White.ToArgb, img.GetPixel(2200, 2600).ToArgb)
-        Tool(frmMain.RectangleToolStripMenuItem)
+        Markup(frmMain.RectangleToolStripMenuItem)
         Drag(2000, 2400, 2400, 2800)
         Assert.Equal(1, mCount)
-        Tool(frmMain.Executemarkups)
+        Markup(frmMain.Executemarkups)
         Assert.Equal(0, mCount)
         Assert.Equal(ColorRedact.ToArgb, img.GetPixel(2200, 2600).ToArgb)
         Assert.Equal(Color.White.ToArgb, img.GetPixel(2200, 3000).ToArgb)

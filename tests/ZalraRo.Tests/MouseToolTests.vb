@@ -42,16 +42,6 @@ Public Class MouseToolTests
         Mouse("Up", x, y)
     End Sub
 
-    ''' <summary>Presses the OK button of a colour dialog.</summary>
-    Shared Sub ColorOK(ByVal f As Form)
-        Dim todo As New Stack(Of Control)({f})
-        Do While todo.Count > 0
-            Dim c As Control = todo.Pop()
-            If TypeOf c Is Button AndAlso c.Text = "OK" Then CType(c, Button).PerformClick() : Exit Sub
-            For Each k As Control In c.Controls : todo.Push(k) : Next
-        Loop
-    End Sub
-
     Shared Function Black(ByVal c As Color) As Boolean
         Return c.R < 60 AndAlso c.G < 60 AndAlso c.B < 60
     End Function
@@ -146,13 +136,13 @@ Public Class MouseToolTests
                                             g.FillRectangle(Brushes.Blue, 50, 50, 100, 100)
                                             g.FillRectangle(Brushes.Red, 250, 50, 100, 100)
                                         End Sub)
-        Dialogs.Answer("Color", AddressOf ColorOK)
+        Dialogs.Answer("Color", Press("OK"))
         frmMain.PickPixelToolStripMenuItem.PerformClick()
         Click(100, 100)
         Assert.Equal(Color.Blue.ToArgb, frmMain.ColorDialog1.Color.ToArgb)
         Assert.Equal("", operationtype)
 
-        Dialogs.Answer("Color", AddressOf ColorOK)
+        Dialogs.Answer("Color", Press("OK"))
         frmMain.ToolStripMenuItemPickColor.PerformClick()
         Click(300, 100)
         Assert.Equal(Color.Red.ToArgb, frmMain.ColorDialog1.Color.ToArgb)
@@ -189,14 +179,14 @@ Public Class MouseToolTests
                                              g.FillRectangle(Brushes.White, 104, 84, 192, 132)
                                          End Sub)
         ColorFlooding = Color.Red
-        Dialogs.Answer("Color", AddressOf ColorOK)
+        Dialogs.Answer("Color", Press("OK"))
         Dialogs.Answer("FormKeep", Dialogs.Tagged("undo"))
         frmMain.FloodingToolStripMenuItem.PerformClick()
         Assert.Equal("colorflood", operationtype)
         Click(200, 150)
         Assert.Equal(0, FloodErrors(False))
 
-        Dialogs.Answer("Color", AddressOf ColorOK)
+        Dialogs.Answer("Color", Press("OK"))
         Dialogs.Answer("FormKeep", Dialogs.Tagged("accept"))
         frmMain.FloodingToolStripMenuItem.PerformClick()
         Click(200, 150)

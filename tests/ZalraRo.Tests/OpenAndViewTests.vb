@@ -29,14 +29,6 @@ Public Class OpenAndViewTests
         c.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
     End Sub
 
-    ''' <summary>Types text into a dialog's text box (Mono's InputBox, a plain Form) and clicks OK.</summary>
-    Shared Function Typed(ByVal text As String) As Action(Of Form)
-        Return Sub(f)
-                   f.Controls.OfType(Of TextBox).First.Text = text
-                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-               End Sub
-    End Function
-
     Shared Sub ClickMouse(ByVal c As Control)
         Raise(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub

@@ -75,4 +75,22 @@ Public Module Pages
         frmMain.openfile2()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>Opens a menu as its button does (its Opening handler sets the items up), closes it
+    ''' and clicks the item.</summary>
+    Public Sub Pick(ByVal button As Button, ByVal menu As ContextMenuStrip, ByVal item As ToolStripItem)
+        button.PerformClick()
+        Application.DoEvents()
+        menu.Close()
+        item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Reformat(ByVal item As ToolStripItem)
+        Pick(frmMain.ButtonMenuProcess, frmMain.ContextMenuStripModify, item)
+    End Sub
+
+    Public Sub Markup(ByVal item As ToolStripItem)
+        Pick(frmMain.ButtonmenuMarkup, frmMain.ContextMenuStripMarkup, item)
+    End Sub
 End Module

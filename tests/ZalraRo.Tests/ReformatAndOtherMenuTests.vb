@@ -13,14 +13,6 @@ Public Class ReformatAndOtherMenuTests
         Pages.Open(Pages.Save(name, Pages.Page(400, 300)))
     End Sub
 
-    ''' <summary>Opens the Reformat menu as its button does (the Opening handler prepares the page),
-    ''' closes it, and clicks the item.</summary>
-    Shared Sub Reformat(ByVal item As ToolStripItem)
-        frmMain.ButtonMenuProcess.PerformClick()
-        frmMain.ContextMenuStripModify.Close()
-        item.PerformClick()
-    End Sub
-
     ''' <summary>Saved versions of the current page in the temporary pages folder.</summary>
     Shared Function Versions() As String()
         Return Directory.GetFiles(tempfolderpages, (100000 + currentpage + 1) & "_*.tif")
@@ -33,14 +25,6 @@ Public Class ReformatAndOtherMenuTests
 
     Shared Function Dark(ByVal x As Integer, ByVal y As Integer) As Boolean
         Return img.GetPixel(x, y).GetBrightness < 0.5
-    End Function
-
-    ''' <summary>Types text into an input box and clicks its button (OK or Cancel).</summary>
-    Shared Function Typed(ByVal text As String, Optional ByVal button As String = "OK") As Action(Of Form)
-        Return Sub(f)
-                   AllControls(f).OfType(Of TextBox).First.Text = text
-                   Press(button)(f)
-               End Sub
     End Function
 
     Shared Sub Key(ByVal k As Keys)
