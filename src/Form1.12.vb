@@ -89,8 +89,9 @@ Partial Public Class Form1
                             Paint_brush.Color = Color.FromArgb(128, mColors(index))
                             Dim RectF1 As RectangleF = mPaths(index).GetBounds
                             ' A highlight whose bounds round to zero width or height throws here.
-                            ' The outer Catch then deletes the item.
-                            Dim Bitmap1 As New Bitmap(CInt(RectF1.Width), CInt(RectF1.Height), PixelFormat.Format24bppRgb)
+                            ' The outer Catch then deletes the item. It is 32-bit ARGB, because
+                            ' libgdiplus makes no colour transparent in a 24-bit bitmap.
+                            Dim Bitmap1 As New Bitmap(CInt(RectF1.Width), CInt(RectF1.Height), PixelFormat.Format32bppArgb)
                             Dim gfx1 As Graphics = Graphics.FromImage(Bitmap1)
                             gfx1.Clear(Color.White)
                             ' The page area under the highlight is copied at 1:1 into a
@@ -741,6 +742,9 @@ Partial Public Class Form1
                         If rectf1.Width > 0 And rectf1.Height > 0 Then
                             e.Graphics.ScaleTransform(1 / ratiox, 1 / ratioy)
                             If mArray(index, 4) > 0 Then
+                                ' libgdiplus blends a 24-bit image drawn with an alpha as if over
+                                ' black; a 32-bit ARGB copy lets the page show through.
+                                If mImage(index).PixelFormat <> PixelFormat.Format32bppArgb Then mImage(index) = New Bitmap(mImage(index))
                                 ' Column 4 scales image alpha through the ColorMatrix. Example:
                                 ' 128 gives 128 / 255, about 0.5.
                                 Dim alpha_number As Single = mArray(index, 4) / 255

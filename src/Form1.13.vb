@@ -50,8 +50,8 @@ Partial Public Class Form1
                         Dim b As RectangleF = mPaths(i).GetBounds
                         ' The bounds are converted to whole pixels. Bounds with zero width or
                         ' height make this constructor throw, and that ends the whole save in the
-                        ' outer Catch.
-                        Dim temp1 As New Bitmap(b.Width, b.Height, Imaging.PixelFormat.Format24bppRgb)
+                        ' outer Catch. It is 32-bit ARGB, as on screen, for MakeTransparent below.
+                        Dim temp1 As New Bitmap(b.Width, b.Height, Imaging.PixelFormat.Format32bppArgb)
                         Dim bg As Graphics = Graphics.FromImage(temp1)
                         bg.Clear(Color.White)
                         bg.DrawImage(img, New Rectangle(0, 0, b.Width, b.Height), b, GraphicsUnit.Pixel)
@@ -640,6 +640,8 @@ Partial Public Class Form1
 
                         Dim b As RectangleF = mPaths(i).GetBounds
                         If mArray(i, 4) > 0 Then 'change transparency
+                            ' As on screen, a 32-bit ARGB copy lets the page show through.
+                            If mImage(i).PixelFormat <> Imaging.PixelFormat.Format32bppArgb Then mImage(i) = New Bitmap(mImage(i))
                             ' mArray(i, 4) scales the image alpha through the colour matrix. A
                             ' value of 128 gives about 0.5.
                             Dim a As Single = mArray(i, 4) / 255

@@ -70,9 +70,9 @@ Partial Public Class Form1
             ' The outline canvas is 80% of the measured text. The others get extra height of 10%
             ' of the dpi, which is 30 px at 300 dpi.
             If operationtype = "watermarkoutline" Then
-                insertimage = New Bitmap(sizetextcalc.Width * 0.8, sizetextcalc.Height * 0.8, PixelFormat.Format24bppRgb)
+                insertimage = New Bitmap(sizetextcalc.Width * 0.8, sizetextcalc.Height * 0.8, PixelFormat.Format32bppArgb)
             Else
-                insertimage = New Bitmap(sizetextcalc.Width, sizetextcalc.Height + 10 * rez / 100, PixelFormat.Format24bppRgb)
+                insertimage = New Bitmap(sizetextcalc.Width, sizetextcalc.Height + 10 * rez / 100, PixelFormat.Format32bppArgb)
             End If
 
 

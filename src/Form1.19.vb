@@ -560,7 +560,9 @@ Partial Public Class Form1
             x = img.HorizontalResolution
             y = img.VerticalResolution
             ' The chosen color becomes fully transparent. outputbits is set to 24 and is put back
-            ' on undo.
+            ' on undo. libgdiplus makes no colour transparent in a 24-bit bitmap; a 32-bit ARGB
+            ' copy takes it.
+            img = New Bitmap(img)
             img.MakeTransparent(ColorDialog1.Color)
             outputbits = 24
             ' The tile pattern shows through the transparent pixels in the preview. Both

@@ -128,6 +128,8 @@ Partial Public Class Form1
         Dim imghor As Integer = CInt(img.HorizontalResolution)
         Dim imgvert As Integer = CInt(img.VerticalResolution)
 
+        ' libgdiplus makes no colour transparent in a 24-bit bitmap; a 32-bit ARGB copy takes it.
+        img = New Bitmap(img)
         img.MakeTransparent(Color.White)
         outputbits = 24
         ' The tile image is shown behind the page, so the areas turned transparent become visible.

@@ -65,7 +65,7 @@ Public Class FormBubble
 
         ' The extra 10% width and 32% height leave room for the 20 px offset and the pointer. With
         ' 400x200, the pointer apex sits at 20+200+40 = 260, inside the 264 px height.
-        Dim bm As New Bitmap(rect.Width * 1.1, rect.Height * 1.32, Imaging.PixelFormat.Format24bppRgb)
+        Dim bm As New Bitmap(rect.Width * 1.1, rect.Height * 1.32, Imaging.PixelFormat.Format32bppArgb)
         Dim g2 As Graphics = Graphics.FromImage(bm)
         ' This near-white background is made transparent later, so a fill of exactly 250,250,250
         ' would vanish with it.

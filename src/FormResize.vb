@@ -326,6 +326,8 @@ Public Class FormResize
                 ' Rotate90FlipNone turns the bitmap clockwise in place, and the bounds swap width
                 ' and height around the same top-left corner. i is an Integer, so the old height
                 ' is rounded before it becomes the width.
+                ' libgdiplus aborts when it turns a bitmap that has been drawn; a copy turns.
+                mImage(currentitem) = CType(mImage(currentitem).Clone, Bitmap)
                 mImage(currentitem).RotateFlip(System.Drawing.RotateFlipType.Rotate90FlipNone)
                 Dim rect As RectangleF = mPaths(currentitem).GetBounds
                 Dim i As Integer
@@ -788,6 +790,8 @@ Public Class FormResize
                     If mImagebackup(currentitem) Is Nothing Then
                         mImagebackup(currentitem) = CType(mImage(currentitem).Clone, System.Drawing.Bitmap)
                     End If
+                    ' libgdiplus makes no colour transparent in a 24-bit bitmap; a 32-bit ARGB copy takes it.
+                    mImage(currentitem) = New Bitmap(mImage(currentitem))
                     mImage(currentitem).MakeTransparent(Color.White)
                     mArray(currentitem, 8) = 1
                 Else

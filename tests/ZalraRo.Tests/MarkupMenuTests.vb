@@ -90,6 +90,8 @@ Public Class MarkupMenuTests
         Assert.Equal("image", mOptions(1))
         Assert.Equal(5, mArray(1, 3))
         Assert.Equal("Note", mText(1))
+        ' Around the balloon the page shows through.
+        Assert.Equal(0, mImage(1).GetPixel(1, 1).A)
         ' 440 x 264 pixels at 96 dpi, in the page's dpi divided by 1.5 and by 2.5.
         Dim r As Single = img.HorizontalResolution
         Assert.Equal(New RectangleF(100, 100, CInt(CInt(440 / 96 * r / 1.5) / 2.5), CInt(CInt(264 / 96 * r / 1.5) / 2.5)), Bounds(1))
@@ -112,6 +114,38 @@ Public Class MarkupMenuTests
     End Sub
 
     <Fact>
+    Public Sub Image_markup_turns_and_lets_the_page_show_through()
+        AppHost.Run(AddressOf Image_markup_turns_and_lets_the_page_show_through_steps)
+    End Sub
+    Shared Sub Image_markup_turns_and_lets_the_page_show_through_steps()
+        ' The page's black bar (200, 100, 400, 100) lies under the image, which is put at (300, 40).
+        Pages.Open(Pages.Save("markup-fade.png", Pages.Page(1600, 800)))
+        Dim white As New Bitmap(300, 100, Imaging.PixelFormat.Format24bppRgb)
+        white.SetResolution(100, 100)
+        Using g = Graphics.FromImage(white)
+            g.Clear(Color.White)
+        End Using
+        Dialogs.Answer("Open", ChooseFile(Pages.Save("markup-white.png", white)))
+        Markup(frmMain.FromFileToolStripMenuItem)
+        currentitem = 1
+        frmMain.openResizeForm()
+        frmresize.ButtonRotate.PerformClick()
+        Assert.Equal(New Size(100, 300), mImage(1).Size)
+        Assert.Equal(New RectangleF(300, 40, 100, 300), Bounds(1))
+        frmresize.CheckBoxWhite.Checked = True
+        Assert.Equal(0, mImage(1).GetPixel(50, 150).A)
+        frmresize.CheckBoxWhite.Checked = False
+        For i As Integer = 1 To 4
+            frmresize.ButtonTransparencyPlus.PerformClick()
+        Next
+        frmresize.ButtonClose.PerformClick()
+        Markup(frmMain.Executemarkups)
+        ' Half-transparent white over the page: white stays white, the bar shows through grey.
+        Assert.Equal(Color.White.ToArgb, img.GetPixel(350, 60).ToArgb)
+        Assert.InRange(img.GetPixel(350, 150).R, 100, 160)
+    End Sub
+
+    <Fact>
     Public Sub Watermarks_solid_and_outline_stamp_and_barcode()
         AppHost.Run(AddressOf Watermarks_solid_and_outline_stamp_and_barcode_steps)
     End Sub
@@ -126,6 +160,8 @@ Public Class MarkupMenuTests
         Dialogs.Answer("FormBarcode", TypeAndOK("AB", "ButtonOK"))
         Markup(frmMain.StampBarcode2)
         Assert.Equal(4, mCount)
+        ' The watermark's grey background is made transparent.
+        Assert.Equal(0, mImage(1).GetPixel(2, 2).A)
         For i As Integer = 1 To 4
             Assert.Equal("barcode", mOptions(i))
             Assert.True(mvalidate(i))

@@ -344,11 +344,16 @@ Public Class MouseMarkupTests
         Assert.Equal(Color.White.ToArgb, img.GetPixel(2200, 2600).ToArgb)
         Markup(frmMain.RectangleToolStripMenuItem)
         Drag(2000, 2400, 2400, 2800)
-        Assert.Equal(1, mCount)
+        ' A yellow highlight across the black bar (400, 500, 800, 500): the white turns yellow, the bar stays black.
+        Markup(frmMain.ToolStripMenuItem1)
+        Drag(200, 600, 1600, 800)
+        Assert.Equal(2, mCount)
         Markup(frmMain.Executemarkups)
         Assert.Equal(0, mCount)
         Assert.Equal(ColorRedact.ToArgb, img.GetPixel(2200, 2600).ToArgb)
         Assert.Equal(Color.White.ToArgb, img.GetPixel(2200, 3000).ToArgb)
+        Assert.Equal(highlightcolor.ToArgb, img.GetPixel(1400, 700).ToArgb)
+        Assert.Equal(Color.Black.ToArgb, img.GetPixel(800, 700).ToArgb)
         frmMain.clearscreen()
     End Sub
 End Class

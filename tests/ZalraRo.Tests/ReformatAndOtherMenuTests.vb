@@ -175,7 +175,10 @@ Public Class ReformatAndOtherMenuTests
         AppHost.Run(AddressOf Make_white_transparent_steps)
     End Sub
     Shared Sub Make_white_transparent_steps()
+        ' Monochrome leaves a 24-bit page here.
         OpenPage("white.png")
+        Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+        Reformat(frmMain.MonoToolStripMenuItem)
         Dim before As Integer = Versions.Length
         Dim dpi As Single = img.HorizontalResolution
         Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
@@ -193,6 +196,8 @@ Public Class ReformatAndOtherMenuTests
     End Sub
     Shared Sub Make_any_color_transparent_keep_or_undo_steps()
         OpenPage("anycolor.png")
+        Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+        Reformat(frmMain.MonoToolStripMenuItem)
         Dim before As Integer = Versions.Length
         frmMain.ColorDialog1.Color = Color.Black
         Dialogs.Answer("Transparency", Press("OK"))
