@@ -196,6 +196,8 @@ Partial Public Class Form1
                 Next
                 If imgfile = "" Then imgfile = tempfolderpages & CStr(100000 + p + 1) & ".tif"
                 img = New Bitmap(imgfile)
+                ' libgdiplus writes no resolution into a TIFF; such a page keeps the 100 dpi default.
+                If img.HorizontalResolution = 0 Then img.SetResolution(resx, resy)
             Else
                 If TiffdecoderON Then
                     If getframe(p) = True Then

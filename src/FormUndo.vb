@@ -51,6 +51,8 @@ Public Class FormUndo
                     ' Sized by the page's physical aspect, as the caller sizes the current page.
                     Dim boxsize As Integer = PictureBox1.Width
                     Dim bfactor As Single = CSng((bmp.Height / bmp.VerticalResolution) / (bmp.Width / bmp.HorizontalResolution))
+                    ' A version that carries no resolution (libgdiplus writes none) has its pixels' aspect.
+                    If Single.IsNaN(bfactor) Then bfactor = CSng(bmp.Height / bmp.Width)
                     Dim showwidth As Integer = boxsize
                     Dim showheight As Integer = boxsize
                     If bfactor > 1 Then

@@ -9,7 +9,7 @@ Imports System.Drawing.Imaging
 Public Class FormsAndRoutinesTests
 
     ' Values read inside a dialog's answer, checked after it closes.
-    Shared seenA, seenB As Object
+    Shared seenA, seenB, seenC As Object
 
     ''' <summary>Opens a 400 x 300 PNG page (96 dpi once read here): white, a black bar at
     ''' (50..150, 37..75) and a grey (100) square at (300..350, 200..250).</summary>
@@ -133,11 +133,15 @@ Public Class FormsAndRoutinesTests
                                        seenA = u.ButtonOK.Enabled
                                        u.ListBox1.SelectedIndex = 0
                                        seenB = u.ButtonOK.Enabled
+                                       seenC = u.PictureBox1.Image.Size
                                        u.ButtonOK.PerformClick()
                                    End Sub)
         Pick(frmMain.ButtonMenuUndo, frmMain.ContextMenuStripUndo, frmMain.Undo2Backups)
         Assert.False(CBool(seenA))
         Assert.True(CBool(seenB))
+        ' The preview of the 400 x 300 page keeps its aspect.
+        Dim preview = CType(seenC, Size)
+        Assert.InRange(preview.Width / preview.Height, 1.3, 1.37)
         Assert.Equal(CByte(255), img.GetPixel(10, 10).R)
         Assert.Equal(dpi, img.HorizontalResolution)
         Assert.Equal(CByte(255), Version(3).GetPixel(10, 10).R)

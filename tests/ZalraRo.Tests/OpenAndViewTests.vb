@@ -159,6 +159,38 @@ Public Class OpenAndViewTests
         Assert.Equal(6, currentpage)
     End Sub
 
+    ''' <summary>The page on screen is page n: the status line names it, img holds it and the view
+    ''' shows img (a wide page wide, a tall one tall).</summary>
+    Shared Sub Shows(ByVal n As Integer, ByVal width As Integer)
+        Assert.Equal(n - 1, currentpage)
+        Assert.StartsWith("Page " & n & " ", frmMain.ToolStripStatusLabelPage.Text)
+        Assert.Equal(width, img.Width)
+        Assert.Equal(img.Width > img.Height, frmMain.PictureBox2.Image.Width > frmMain.PictureBox2.Image.Height)
+    End Sub
+
+    <Fact>
+    Public Sub Next_and_prior_page_after_markups_show_the_page_the_status_line_names()
+        AppHost.Run(AddressOf Next_and_prior_page_after_markups_steps)
+    End Sub
+    Shared Sub Next_and_prior_page_after_markups_steps()
+        Pages.Open(Pages.Save("marked.tif", Pages.Page(400, 200), Pages.Page(200, 400), Pages.Page(420, 200)))
+        For Each reply In {"No", "Yes"}
+            Markup(frmMain.RectangleToolStripMenuItem)
+            MarkupMenuTests.Drag(New Point(20, 20), New Point(60, 60))
+            Dialogs.Answer("Markups", Press(reply))
+            frmMain.NextPageToolStrip.PerformClick()
+            Assert.Contains("Markups", Dialogs.Seen)
+            ' No keeps the page with its markups burned in; Yes goes on.
+            If reply = "No" Then
+                Shows(1, 400)
+                frmMain.NextPageToolStrip.PerformClick()
+            End If
+            Shows(2, 200)
+            frmMain.PriorPageToolStrip.PerformClick()
+            Shows(1, 400)
+        Next
+    End Sub
+
     <Fact>
     Public Sub Thumbnail_column_scrolls_and_opens_pages()
         AppHost.Run(AddressOf Thumbnail_column_scrolls_and_opens_pages_steps)
