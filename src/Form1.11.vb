@@ -59,8 +59,12 @@ Partial Public Class Form1
 			' The three points are where the source's upper-left, upper-right and lower-left
 			' corners land. GDI+ infers the fourth corner, which gives the rotation without a
 			' rotate transform.
-			gr.DrawImage(img, New PointF() {p0, p1, p2})
+			' libgdiplus leaves out the translation when it draws to three points, so the points are
+			' moved by it first.
+			Dim corners() As PointF = {p0, p1, p2}
+			gr.Transform.TransformPoints(corners)
 			gr.ResetTransform()
+			gr.DrawImage(img, corners)
 
 			gt.Clear(Color.White)
 			' newimg is disposed below, so img must not hold newimg itself.

@@ -83,17 +83,34 @@ Public Class ReformatAndOtherMenuTests
         AppHost.Run(AddressOf Other_angle_rotates_by_the_typed_angle_steps)
     End Sub
     Shared Sub Other_angle_rotates_by_the_typed_angle_steps()
-        OpenPage("angle.png")
-        Dim before As Integer = Versions.Length
-        Dim dpi As Single = img.HorizontalResolution
-        Dialogs.Answer("Form", Typed("30"))
-        Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
-        Reformat(frmMain.OtherRotation)
-        ' cos 30 * 400 + sin 30 * 300 = 496 wide, sin 30 * 400 + cos 30 * 300 = 460 high.
-        Assert.Equal(New Size(496, 460), img.Size)
-        Assert.Equal(dpi, img.HorizontalResolution)
-        Assert.True(Versions.Length > before)
-        before = Versions.Length
+        ' A 600 x 400 page with a mark at its centre and one in each corner.
+        Dim marks() As Point = {New Point(300, 200), New Point(16, 16), New Point(584, 16), New Point(16, 384), New Point(584, 384)}
+        Dim marked As Bitmap = Pages.Page(600, 400)
+        Using g = Graphics.FromImage(marked)
+            For Each p In marks
+                g.FillRectangle(Brushes.Black, p.X - 8, p.Y - 8, 16, 16)
+            Next
+        End Using
+        Dim file As String = Pages.Save("angle.png", marked)
+        For Each turn In {Tuple.Create(10, New Size(660, 498)), Tuple.Create(-5, New Size(633, 451))}
+            Pages.Open(file)
+            Dim before As Integer = Versions.Length
+            Dim dpi As Single = img.HorizontalResolution
+            Dialogs.Answer("Form", Typed(CStr(turn.Item1)))
+            Dialogs.Answer("FormKeep", Dialogs.Click("ButtonOK"))
+            Reformat(frmMain.OtherRotation)
+            Assert.Equal(turn.Item2, img.Size)
+            Assert.Equal(dpi, img.HorizontalResolution)
+            Assert.True(Versions.Length > before)
+            ' The page is whole and centred: each mark lies where turning the page about its centre puts it.
+            Dim rad As Double = turn.Item1 * Math.PI / 180
+            For Each p In marks
+                Dim x As Double = img.Width / 2 + (p.X - 300) * Math.Cos(rad) - (p.Y - 200) * Math.Sin(rad)
+                Dim y As Double = img.Height / 2 + (p.X - 300) * Math.Sin(rad) + (p.Y - 200) * Math.Cos(rad)
+                Assert.True(Dark(CInt(x), CInt(y)), turn.Item1 & " degrees: the mark at " & p.ToString)
+            Next
+        Next
+        Dim count As Integer = Versions.Length
         ' A right angle is refused, and Cancel leaves the page as it is.
         Dialogs.Answer("Form", Typed("90"))
         Dialogs.Answer("Rotation", Press("OK"))
@@ -101,8 +118,8 @@ Public Class ReformatAndOtherMenuTests
         Assert.Contains("Rotation", Dialogs.Seen)
         Dialogs.Answer("Form", Typed("", "Cancel"))
         Reformat(frmMain.OtherRotation)
-        Assert.Equal(New Size(496, 460), img.Size)
-        Assert.Equal(before, Versions.Length)
+        Assert.Equal(New Size(633, 451), img.Size)
+        Assert.Equal(count, Versions.Length)
     End Sub
 
     <Fact>
