@@ -236,7 +236,8 @@ Partial Public Class Form1
 		End Try
 	End Sub
 	Protected Overrides Sub OnResize(ByVal e As EventArgs)
-
+		' The base raises Resize, whose handler lays the window out again.
+		MyBase.OnResize(e)
 		Me.Invalidate()
 	End Sub
 	Public Sub email(ByVal filename As String)

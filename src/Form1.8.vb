@@ -62,8 +62,6 @@ Partial Public Class Form1
             If startpage > 0 Then startpage = startpage - 1
 
 
-            VScrollBar3.Value = startpage
-
             Dim bmp2 As Bitmap = Nothing
 
             Dim k As Integer
@@ -274,6 +272,8 @@ Partial Public Class Form1
             VScrollBar3.SmallChange = 1
             ' One large step moves by the five visible slots.
             VScrollBar3.LargeChange = 5
+            ' Set after Maximum and LargeChange: Mono's scroll bar moves Value back to fit them.
+            VScrollBar3.Value = startpage
 
             result = Me.showmarker()
 

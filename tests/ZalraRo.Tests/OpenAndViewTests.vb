@@ -223,6 +223,51 @@ Public Class OpenAndViewTests
     End Sub
 
     <Fact>
+    Public Sub Thumbnails_switched_on_at_the_last_page_open_the_page_each_slot_shows()
+        AppHost.Run(AddressOf Thumbnails_at_the_last_page_steps)
+    End Sub
+    Shared Sub Thumbnails_at_the_last_page_steps()
+        Pages.Open(Pages.Save("thumbs3.tif", Enumerable.Range(1, 3).Select(AddressOf Numbered).ToArray))
+        If thumbsenabled Then Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
+        frmMain.NextPageToolStrip.PerformClick()
+        frmMain.NextPageToolStrip.PerformClick()
+        Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
+        Try
+            Dim slots() As PictureBox = {frmMain.Page1, frmMain.Page2}
+            Dim labels() As Label = {frmMain.LabelPage1, frmMain.LabelPage2}
+            For k As Integer = 0 To 1
+                Dim shown As Integer = CInt(labels(k).Text)
+                ' The slot's picture is that page: 200 + 10 * n wide for 150 high.
+                Assert.InRange(slots(k).Image.Width / slots(k).Image.Height * 150, 196 + 10 * shown, 204 + 10 * shown)
+                Raise(slots(k), "OnClick", EventArgs.Empty)
+                Assert.Equal(shown, currentpage + 1)
+            Next
+        Finally
+            Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Resizing_the_window_lays_the_page_view_out_again()
+        AppHost.Run(AddressOf Resizing_the_window_steps)
+    End Sub
+    Shared Sub Resizing_the_window_steps()
+        Pages.Open(Pages.Save("resize-window.png", Numbered(1)))
+        Dim before As Size = frmMain.Size
+        Dim panel As Rectangle = frmMain.Panel1.Bounds
+        Try
+            frmMain.Size = New Size(before.Width + 200, before.Height)
+            Application.DoEvents()
+            Assert.Equal(panel.Left, frmMain.Panel1.Left)
+            Assert.Equal(panel.Width + 200, frmMain.Panel1.Width)
+        Finally
+            frmMain.Size = before
+            Application.DoEvents()
+        End Try
+        Assert.Equal(panel, frmMain.Panel1.Bounds)
+    End Sub
+
+    <Fact>
     Public Sub Zoom_in_out_and_cancel()
         AppHost.Run(AddressOf Zoom_in_out_and_cancel_steps)
     End Sub
