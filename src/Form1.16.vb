@@ -284,6 +284,8 @@ Partial Public Class Form1
                     ' A Bitmap built from a file keeps the file locked until the bitmap is
                     ' disposed.
                     ModuleGlobal.mImage(ModuleGlobal.mCount) = New Bitmap(ModuleGlobal.imagefilename)
+                    ' libgdiplus reads a JPEG that stores no density unit at 0 dpi; GDI+ reads it at 96.
+                    If ModuleGlobal.mImage(ModuleGlobal.mCount).HorizontalResolution = 0 Then ModuleGlobal.mImage(ModuleGlobal.mCount).SetResolution(96, 96)
 
                     Application.DoEvents()
 

@@ -294,6 +294,12 @@ Partial Public Class Form1
 
 
             PictureBoxThumbnail.BringToFront()
+            ' Under Mono a slot's new border gives it a new window on top, Page1's first, and the
+            ' marker is stacked right under the control before it (Page2), over Page1. The slots
+            ' are brought in front again, so the marker stays behind each of them.
+            For Each slot As PictureBox In {Page1, Page2, Page3, Page4, Page5}
+                slot.BringToFront()
+            Next
 
             Label3.Text = "Pages " & VScrollBar3.Value + 1 & " - " & k1
 
@@ -755,8 +761,8 @@ Partial Public Class Form1
             'Select local page
             Dim lPageCount As Integer = pgs_print - 1
 
-            fieldwidth = PrintDocument1.DefaultPageSettings.Bounds.Width - 50
-            fieldheight = PrintDocument1.DefaultPageSettings.Bounds.Height - 37
+            fieldwidth = e.PageBounds.Width - 50
+            fieldheight = e.PageBounds.Height - 37
 
             ' Printer copies
             Dim print_copies As Integer = PrintDocument1.PrinterSettings.Copies
@@ -995,8 +1001,8 @@ Partial Public Class Form1
             Dim fieldwidth As Integer
             Dim fieldheight As Integer
 
-            fieldwidth = PrintDocument2.DefaultPageSettings.Bounds.Width - 50
-            fieldheight = PrintDocument2.DefaultPageSettings.Bounds.Height - 37
+            fieldwidth = e.PageBounds.Width - 50
+            fieldheight = e.PageBounds.Height - 37
 
             ' Printer copies
             Dim print_copies As Integer = PrintDocument2.PrinterSettings.Copies

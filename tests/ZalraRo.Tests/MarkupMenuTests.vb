@@ -111,6 +111,16 @@ Public Class MarkupMenuTests
         Assert.Equal("image", mOptions(1))
         Assert.Equal(New RectangleF(300, 40, 100, 50), Bounds(1))
         Assert.Equal(New Size(100, 50), mImage(1).Size)
+        ' A JPEG whose JFIF header stores no density unit (units 0, density 1 x 1) is read as 96 dpi.
+        Dim jpeg As String = Pages.Save("markup-nodensity.jpg", Pages.Page(100, 80))
+        Dim bytes() As Byte = IO.File.ReadAllBytes(jpeg)
+        Array.Copy(New Byte() {0, 0, 1, 0, 1}, 0, bytes, 13, 5)
+        IO.File.WriteAllBytes(jpeg, bytes)
+        Dialogs.Answer("Open", ChooseFile(jpeg))
+        Markup(frmMain.FromFileToolStripMenuItem)
+        Assert.Equal(2, mCount)
+        Dim r As Single = img.HorizontalResolution
+        Assert.Equal(New RectangleF(300, 40, CInt(100 / 96 * r), CInt(80 / 96 * r)), Bounds(2))
     End Sub
 
     <Fact>

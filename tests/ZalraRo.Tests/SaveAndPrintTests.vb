@@ -226,16 +226,19 @@ Public Class SaveAndPrintTests
         AppHost.Run(AddressOf Print_prints_all_pages_or_the_chosen_page_as_PDF_steps)
     End Sub
     Shared Sub Print_prints_all_pages_or_the_chosen_page_as_PDF_steps()
-        Pages.Open(ThreePages(Fresh("print")))
+        Pages.Open(Made(Fresh("print"), "print.tif", Pages.Page(400, 300), Pages.Page(850, 1100), Pages.Page(300, 300)))
         Dim before = PdfsNow()
         Dialogs.Answer("Print", PrintOK())
         frmMain.PrintToolStrip.PerformClick()
         Dim printed = PrintedPages(before)
         Assert.Equal(3, printed.Count)
-        ' Each page prints at its size at 100 dpi: its bar is w/4 x h/8 inches wide.
+        ' A page that fits prints at its size at 100 dpi: its bar is w/4 x h/8 inches.
+        Assert.InRange(DarkBox(printed(0)).Width, 48, 52)
+        ' The 8.5 x 11 inch page is shrunk to A4's field (8.27 inches less 0.5) by 0.914: at 50 dpi
+        ' its 2.12 x 1.37 inch bar is 97 x 63.
         Dim bar = DarkBox(printed(1))
-        Assert.InRange(bar.Width, 23, 27)
-        Assert.InRange(bar.Height, 35, 40)
+        Assert.InRange(bar.Width, 95, 99)
+        Assert.InRange(bar.Height, 61, 65)
 
         before = PdfsNow()
         Dialogs.Answer("Print", PrintOK(2, 2))
@@ -250,7 +253,7 @@ Public Class SaveAndPrintTests
         AppHost.Run(AddressOf Markup_print_current_page_prints_the_page_as_shown_steps)
     End Sub
     Shared Sub Markup_print_current_page_prints_the_page_as_shown_steps()
-        Pages.Open(Made(Fresh("markup-print"), "turned.png", Pages.Page(400, 300)))
+        Pages.Open(Made(Fresh("markup-print"), "turned.png", Pages.Page(850, 1100)))
         Dialogs.Answer("FormKeep", Dialogs.Tagged("accept"))
         frmMain.UpsideToolStripMenuItem.PerformClick()
         ' The Markup menu offers the print once the page is edited.
@@ -262,11 +265,12 @@ Public Class SaveAndPrintTests
         frmMain.PrintMarkupPage.PerformClick()
         Dim printed = PrintedPages(before)
         Assert.Equal(1, printed.Count)
-        ' Turned upside down, the bar (1 x 3/8 inch) lies in the lower right of the 4 x 3 inch page:
-        ' at 50 dpi from (125, 112) on instead of (25, 18), past the printer's margin.
+        ' The page is shrunk to A4's field width (7.77 inches): at 50 dpi its bar, a quarter of the
+        ' page's width, is 97 wide. Turned upside down, the bar lies in the lower right, from
+        ' (243, 377) on instead of (49, 63).
         Dim bar = DarkBox(printed(0))
-        Assert.InRange(bar.Width, 48, 52)
-        Assert.True(bar.Left > 100 AndAlso bar.Top > 90, "bar at " & bar.ToString)
+        Assert.InRange(bar.Width, 95, 99)
+        Assert.True(bar.Left > 230 AndAlso bar.Top > 360, "bar at " & bar.ToString)
     End Sub
 
     <Fact>
