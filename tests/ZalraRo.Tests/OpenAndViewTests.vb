@@ -204,6 +204,20 @@ Public Class OpenAndViewTests
             Assert.True(frmMain.PanelThumbnails.Visible)
             Assert.NotNull(frmMain.Page5.Image)
             Assert.Equal("1", frmMain.LabelPage1.Text)
+            frmMain.Refresh()
+            Application.DoEvents()
+            ' The slot as the screen shows it, with 4 pixels around it.
+            Dim shot As New Bitmap(132, 132)
+            Using g = Graphics.FromImage(shot)
+                g.CopyFromScreen(frmMain.PanelThumbnails.PointToScreen(New Point(frmMain.Page1.Left - 4, frmMain.Page1.Top - 4)), Point.Empty, shot.Size)
+            End Using
+            ' Page 1's thumbnail is 120 x 86 inside the slot's border: white, with its bar from
+            ' (15, 10) to (45, 20).
+            Assert.True(shot.GetPixel(5 + 100, 5 + 60).GetBrightness > 0.9, "page 1 is not shown")
+            Assert.True(shot.GetPixel(5 + 30, 5 + 15).GetBrightness < 0.2, "page 1's bar is not shown")
+            ' The marker shows 2 pixels around the slot.
+            Assert.Equal(SystemColors.Highlight.ToArgb, shot.GetPixel(3, 60).ToArgb)
+            Assert.Equal(SystemColors.Highlight.ToArgb, shot.GetPixel(60, 129).ToArgb)
             Raise(frmMain.Page3, "OnClick", EventArgs.Empty)
             Assert.Equal(2, currentpage)
             Assert.Equal(230, img.Width)
@@ -242,34 +256,6 @@ Public Class OpenAndViewTests
                 Raise(slots(k), "OnClick", EventArgs.Empty)
                 Assert.Equal(shown, currentpage + 1)
             Next
-        Finally
-            Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Thumbnail_column_at_the_first_page_shows_it_framed_in_slot_1()
-        AppHost.Run(AddressOf Thumbnail_frame_steps)
-    End Sub
-    Shared Sub Thumbnail_frame_steps()
-        Pages.Open(Pages.Save("thumbs-frame.tif", Enumerable.Range(1, 3).Select(AddressOf Numbered).ToArray))
-        If thumbsenabled Then Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
-        Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
-        Try
-            frmMain.Refresh()
-            Application.DoEvents()
-            ' The slot as the screen shows it, with 4 pixels around it.
-            Dim shot As New Bitmap(132, 132)
-            Using g = Graphics.FromImage(shot)
-                g.CopyFromScreen(frmMain.PanelThumbnails.PointToScreen(New Point(frmMain.Page1.Left - 4, frmMain.Page1.Top - 4)), Point.Empty, shot.Size)
-            End Using
-            ' Page 1's thumbnail is 120 x 86 inside the slot's border: white, with its bar from
-            ' (15, 10) to (45, 20).
-            Assert.True(shot.GetPixel(5 + 100, 5 + 60).GetBrightness > 0.9, "page 1 is not shown")
-            Assert.True(shot.GetPixel(5 + 30, 5 + 15).GetBrightness < 0.2, "page 1's bar is not shown")
-            ' The marker shows 2 pixels around the slot.
-            Assert.Equal(SystemColors.Highlight.ToArgb, shot.GetPixel(3, 60).ToArgb)
-            Assert.Equal(SystemColors.Highlight.ToArgb, shot.GetPixel(60, 129).ToArgb)
         Finally
             Raise(frmMain.PictureBoxThumbnail, "OnClick", EventArgs.Empty)
         End Try
