@@ -14,8 +14,8 @@ Partial Public Class Form1
     ''' <summary>
     ''' Rebuilds the shared edit panel for the item at currentitem. Every optional control is first
     ''' hidden and reset, then only the ones for that item type are shown, and the panel is placed
-    ''' beside the item. Any exception is caught and dropped, so a failure part way leaves the panel
-    ''' as far as it got, neither shown nor reported.
+    ''' beside the item. Any exception is caught and reported as E164, so a failure part way leaves
+    ''' the panel as far as it got, not shown.
     ''' </summary>
     Public Sub openResizeForm()
         Try
@@ -38,6 +38,7 @@ Partial Public Class Form1
             frmresize.ButtonTransparencyPlus.Visible = False
             frmresize.ButtonTransparencyMinus.Visible = False
             frmresize.LabelOpacity.Visible = False
+            frmresize.ButtonTransparency.Enabled = True
             frmresize.ButtonTransparencyPlus.Enabled = True
             frmresize.ButtonTransparencyMinus.Enabled = True
 
@@ -646,14 +647,14 @@ Partial Public Class Form1
             frmresize.Labelcurrentitem.Text = currentitem
             frmresize.Text = "Edit"
             frmresize.op = ""
-            frmresize.ButtonUtility.Focus()
             frmresize.Show()
+            frmresize.ButtonUtility.Focus()
             ' Lets pending messages run so the newly shown panel paints before PictureBox2 is
             ' redrawn.
             Application.DoEvents()
             PictureBox2.Refresh()
         Catch ex As Exception
-
+            frmMain.reporterror("E164", ex.Message)
         End Try
 
     End Sub

@@ -133,6 +133,8 @@ Partial Public Class Form1
 				' A failed save only beeps, and the method still goes on to open filen.
 				Beep()
 			End Try
+			gp.Dispose()
+			bm.Dispose()
 			excluderecentfiles = True
 			Application.DoEvents()
 			' openfile2 gets the file only through sourcefile, so sourcefile and the flags must be
@@ -244,7 +246,7 @@ Partial Public Class Form1
 		Try
 
 			Dim confirgquotestring As String
-			If currentfile.IndexOf(" ") <> -1 Then
+			If filename.IndexOf(" ") <> -1 Then
 				confirgquotestring = "/a " & Chr(34) & filename & Chr(34)
 			Else
 				confirgquotestring = "/a " & filename
@@ -254,7 +256,7 @@ Partial Public Class Form1
 			Dim emailapp As String = ""
 			' If the mailto key is missing, rk is Nothing and the next line throws. The error then
 			' ends in the message box.
-			Dim rk As RegistryKey = Registry.ClassesRoot.OpenSubKey("mailto\shell\open\command", True)
+			Dim rk As RegistryKey = Registry.ClassesRoot.OpenSubKey("mailto\shell\open\command")
 			emailapp = rk.GetValue("").tolower
 			' The command is lowercased, cut just after the first ".exe", stripped of a leading
 			' quote and then requoted if it has spaces. For example, "c:\my mail\m.exe" %1 becomes

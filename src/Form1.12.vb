@@ -102,11 +102,11 @@ Partial Public Class Form1
                             Dim a, b, c As Integer, color_temp As Color
                             Dim find_white As Boolean = False
                             If mColors(index) <> Color.Black Then
-                                ' Only non-black highlights scan the page. The scan reads row (Y +
-                                ' Height) / 2 from left to right and stops at the first run of
-                                ' more than 10 pure white pixels. Reads outside the page throw and
-                                ' are skipped.
-                                a = 0 : b = 0 : c = CInt((RectF1.Y + RectF1.Height) / 2)
+                                ' Only non-black highlights scan the page. The scan reads the
+                                ' middle row, Y + Height / 2, from left to right and stops at the
+                                ' first run of more than 10 pure white pixels. Reads outside the
+                                ' page throw and are skipped.
+                                a = 0 : b = 0 : c = CInt(RectF1.Y + RectF1.Height / 2)
                                 For b = CInt(RectF1.X) To CInt(RectF1.X + RectF1.Width - 10)
                                     Try
                                         color_temp = img.GetPixel(b, c)
@@ -450,13 +450,12 @@ Partial Public Class Form1
                             End If
                             ' Arc height comes from the stored value times ratiox. Example: a
                             ' 200-unit chord with a stored value of 25 and ratiox 2 gives a height
-                            ' of 50 and radius2 = (100*100 + 50*25) / 100 = 112.5, which CInt
-                            ' rounds to 112.
-                            Dim radius2 As Integer = CInt(((i_length_path / 2) * (i_length_path / 2) + (_radius * mArray(index, 13))) / (_radius * 2))
+                            ' of 50 and radius2 = (100*100 + 50*50) / 100 = 125.
+                            Dim radius2 As Integer = CInt(((i_length_path / 2) * (i_length_path / 2) + (_radius * _radius)) / (_radius * 2))
                             Dim anglearc As Single = CInt(radius2 * 2)
                             ' The sweep passed to AddArc is twice the half-angle whose cosine is
-                            ' (radius2 - height) / radius2. In the same example, acos(62/112) is
-                            ' about 56.4 degrees, so the sweep is about 113 degrees.
+                            ' (radius2 - height) / radius2. In the same example, acos(75/125) is
+                            ' about 53.1 degrees, so the sweep is about 106 degrees.
                             Dim newradius As Integer = CInt(Math.Acos((radius2 - _radius) / radius2) * 180 / Math.PI * 2)
                             ' The start angle is the chord direction plus 270, minus half the
                             ' sweep, so the arc is centred on the chord's normal.
@@ -577,7 +576,7 @@ Partial Public Class Form1
                             Else
                                 Paint_Pen2.Color = mColors(index)
                             End If
-                            Paint_Pen2.Width = CType((mArray(index, 5) - 1) * ratiox, Single)
+                            Paint_Pen2.Width = CType((mArray(index, 5) - 1) * pattern_width, Single)
                             If mArray(index, 5) > 1 Then
                                 e.Graphics.DrawPath(Paint_Pen2, mPaths(index))
                             End If
@@ -661,7 +660,7 @@ Partial Public Class Form1
                                 horizontaltext = True
                             Case 360
                                 If mArray(index, 16) = 0 Then
-                                    rectf4.X = CInt(rectf3.X - rectf3.Width)
+                                    rectf4.X = CInt(rectf3.X)
                                 ElseIf mArray(index, 16) = 1 Then
                                     rectf4.X = CInt(rectf3.X - rectf3.Width / 2)
                                 ElseIf mArray(index, 16) = 2 Then

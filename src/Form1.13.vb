@@ -61,13 +61,13 @@ Partial Public Class Form1
                         ' fill below.
                         If mColors(i) <> Color.Black Then
                             Dim pc As Integer = 0
-                            ' More than 10 pure white pixels on the sampled row count as text on a
+                            ' More than 10 pure white pixels on the middle row count as text on a
                             ' light background. A pixel read that throws is swallowed, so the scan
                             ' just moves on. The last 10 columns of the bounds are not sampled.
                             For a As Integer = b.X To b.X + b.Width - 10
                                 Dim cl As Color
                                 Try
-                                    cl = img.GetPixel(a, CInt((b.Y + b.Height) / 2))
+                                    cl = img.GetPixel(a, CInt(b.Y + b.Height / 2))
                                     If cl.R = 255 And cl.G = 255 And cl.B = 255 Then
                                         pc += 1
                                         If pc > 10 Then
@@ -452,7 +452,7 @@ Partial Public Class Form1
                             ' its height. With ratiox 1, a 200 px chord and a bow of 20: (100*100
                             ' + 20*20) / 40 = 260, so arcsize is 520 and arclen is 2 *
                             ' acos(240/260) = 45 degrees.
-                            Dim r2 As Integer = ((r1 / 2) * (r1 / 2) + value * mArray(i, 13)) / (value * 2)
+                            Dim r2 As Integer = ((r1 / 2) * (r1 / 2) + value * value) / (value * 2)
                             Dim arcsize As Single = r2 * 2
                             Dim arclen As Integer = CInt(Math.Acos((r2 - value) / r2) * 180 / Math.PI * 2)
                             Dim sweepangle As Single = angle + 270 - arclen / 2
@@ -617,6 +617,8 @@ Partial Public Class Form1
                             ' font is drawn at 12 pt.
                             Dim f1 As New Font(mFonts(i).FontFamily, mFonts(i).Size / ratiox, mFonts(i).Style)
                             gt.DrawString(mText(i), f1, Paint_brush, b.X, b.Y, sf)
+                            f1.Dispose()
+                            sf.Dispose()
                         Else
                             Paint_brush.Color = mColors(i)
 

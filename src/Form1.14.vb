@@ -238,6 +238,7 @@ Partial Public Class Form1
                 insertimage.SetResolution(hresolution, hresolution)
                 tempbmp.Dispose()
                 g.Dispose()
+                tempimage.Dispose()
 
             End If
 
@@ -369,8 +370,11 @@ Partial Public Class Form1
                 gt.Clear(Color.White)
                 gt.DrawImage(showimage, srcrect, New Rectangle(0, 0, showimage.Width, showimage.Height), GraphicsUnit.Pixel)
             Else
-                ' With any other meth, the page is cropped to srcrect.
+                ' With any other meth, the page is cropped to srcrect, and gt is rebuilt on it.
+                gt.Dispose()
+                img.Dispose()
                 img = showimage.Clone
+                gt = Graphics.FromImage(img)
             End If
             Application.DoEvents()
             ' Both branches leave img at the page's original dpi.

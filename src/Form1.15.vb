@@ -101,13 +101,13 @@ Partial Public Class Form1
                 gg.DrawPath(New Pen(Color.Black, wid), gPath)
                 gg.FillPath(New SolidBrush(Color.Gray), gPath)
             ElseIf operationtype = "stamp" Then
-                Dim lr() As String = stamptext.Split(vbNewLine)
+                Dim lr() As String = stamptext.Split(New String() {vbNewLine}, StringSplitOptions.None)
                 If lr.GetUpperBound(0) > 0 Then
                     Dim lntext As SizeF = gg.MeasureString("XXX", fnt)
                     Dim lnskip As Single = lntext.Height * 0.8
                     Dim startpoint As New Point(tt.X, 15)
                     For n = 0 To lr.GetUpperBound(0)
-                        If n > 1 Then startpoint.Y = startpoint.Y + lnskip
+                        If n > 0 Then startpoint.Y = startpoint.Y + lnskip
                         gg.DrawString(lr(n), fnt, Brushes.Black, startpoint, js)
                     Next
 

@@ -35,7 +35,7 @@ Partial Public Class Form1
                     ' Under 10 screen pixels on either side the step is ignored and the old path
                     ' stays.
                     If rectb.Width / ModuleGlobal.ratiox < 10 Or rectb.Height / ModuleGlobal.ratioy < 10 Then Exit Sub
-                    ModuleGlobal.mPaths(ModuleGlobal.currentitem) = Nothing
+                    ModuleGlobal.mPaths(ModuleGlobal.currentitem).Dispose()
                     ModuleGlobal.mPaths(ModuleGlobal.currentitem) = New System.Drawing.Drawing2D.GraphicsPath
                     ModuleGlobal.mPaths(ModuleGlobal.currentitem).AddRectangle(rectb)
                     Dim rect As RectangleF = ModuleGlobal.mPaths(ModuleGlobal.currentitem).GetBounds()
@@ -64,7 +64,7 @@ Partial Public Class Form1
                         ' path.
                         If endpoint.X - startpoint.X < 5 Or endpoint.Y - startpoint.Y < 5 Then PanelResize.Visible = False : Exit Sub
 
-                        If endpoint.X - startpoint.X < 5 * ModuleGlobal.ratiox And endpoint.Y - startpoint.Y < 5 * ModuleGlobal.ratiox Then PanelResize.Visible = False : Exit Sub
+                        If endpoint.X - startpoint.X < 5 * ModuleGlobal.ratiox And endpoint.Y - startpoint.Y < 5 * ModuleGlobal.ratioy Then PanelResize.Visible = False : Exit Sub
 
                         ' The old path is disposed before it is replaced, releasing its GDI+
                         ' resources.
@@ -125,7 +125,7 @@ Partial Public Class Form1
 
                         If endpoint.X - startpoint.X < 5 Or endpoint.Y - startpoint.Y < 5 Then PanelResize.Visible = False : Exit Sub
 
-                        If endpoint.X - startpoint.X < 5 * ModuleGlobal.ratiox And endpoint.Y - startpoint.Y < 5 * ModuleGlobal.ratiox Then PanelResize.Visible = False : Exit Sub
+                        If endpoint.X - startpoint.X < 5 * ModuleGlobal.ratiox And endpoint.Y - startpoint.Y < 5 * ModuleGlobal.ratioy Then PanelResize.Visible = False : Exit Sub
 
                         ModuleGlobal.mPaths(ModuleGlobal.currentitem).Dispose()
                         ModuleGlobal.mPaths(ModuleGlobal.currentitem) = New System.Drawing.Drawing2D.GraphicsPath
@@ -256,6 +256,7 @@ Partial Public Class Form1
             ModuleGlobal.mCount -= 1
 
             ModuleGlobal.frmBarcode.Close()
+            ModuleGlobal.frmMain.reporterror("E143", ex.Message)
 
         End Try
 
@@ -449,6 +450,7 @@ Partial Public Class Form1
             ModuleGlobal.mColors(it) = Nothing
             ModuleGlobal.mOptions(it) = ""
             ModuleGlobal.mText(it) = ""
+            If ModuleGlobal.mImage(it) IsNot Nothing Then ModuleGlobal.mImage(it).Dispose()
             ModuleGlobal.mImage(it) = Nothing
             ModuleGlobal.mImagebackup(it) = Nothing
 

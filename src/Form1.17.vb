@@ -303,7 +303,6 @@ Partial Public Class Form1
             ' execute command
             proc.Start()
             proc.Close()
-            Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message & ". Try www.vendor.example or www.vendor-docs.example")
         End Try
@@ -834,19 +833,19 @@ Partial Public Class Form1
 
     Private Sub Recent2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Recent2.Click
         ' open second recent file
-        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(0)
+        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(1)
         frmMain.openfileprelim(arrayrecentfiles(1))
     End Sub
 
     Private Sub Recent3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Recent3.Click
         ' open third recent file
-        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(0)
+        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(2)
         frmMain.openfileprelim(arrayrecentfiles(2))
     End Sub
 
     Private Sub Recent4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Recent4.Click
         ' open fourth recent file
-        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(0)
+        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(3)
         frmMain.openfileprelim(arrayrecentfiles(3))
     End Sub
 

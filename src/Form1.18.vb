@@ -9,12 +9,12 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub Recent5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Recent5.Click
-        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(0)
+        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(4)
         frmMain.openfileprelim(arrayrecentfiles(4))
     End Sub
 
     Private Sub Recent6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Recent6.Click
-        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(0)
+        frmMain.OpenFileDialog1.FileName = arrayrecentfiles(5)
         frmMain.openfileprelim(arrayrecentfiles(5))
     End Sub
 
@@ -78,7 +78,7 @@ Partial Public Class Form1
 
         RecentFilesToolStripMenuItem.Enabled = False
         For i = 0 To 5
-            If arrayrecentfiles(0) <> "" Then
+            If arrayrecentfiles(i) <> "" Then
                 RecentFilesToolStripMenuItem.Enabled = True
             End If
         Next

@@ -156,7 +156,9 @@ Partial Public Class Form1
     End Sub
     Private Sub ToolStripMenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyFilename.Click
         clearscreen()
-        ' Clipboard.SetText throws when given Nothing or an empty string.
+        ' Clipboard.SetText throws when given Nothing or an empty string, so with no file open
+        ' nothing is copied.
+        If currentfile = "" Then Exit Sub
         Clipboard.SetText((currentfile))
     End Sub
     ' Functions
@@ -200,6 +202,7 @@ Partial Public Class Form1
             g.DrawString(txt, helpfont, Brushes.White, New Point(2, CInt(newheight)))
             g.Dispose()
             helpfont.Dispose()
+            brush.Dispose()
         Catch exc As Exception
         End Try
     End Sub

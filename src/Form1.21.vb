@@ -45,6 +45,7 @@ Partial Public Class Form1
                     originalbackup.Save(destname, codexinfo, eps)
                 End If
             Catch ex2 As Exception
+                frmMain.reporterror("E515", ex2.Message)
             End Try
             ' An outputbits of 0 is switched to 1 and convert2mono runs before img is saved.
             If outputbits = 0 Then
@@ -290,8 +291,8 @@ Partial Public Class Form1
                     targetFileName = svD.FileName
                     extensionName = Path.GetExtension(targetFileName).ToLower
                     Dim validflag As Boolean = False
-                    Dim valideextensions = ".tif.bmp.png.jpg.gif.jpeg.tiff"
-                    If valideextensions.IndexOf(extensionName) >= 0 Then
+                    Dim valideextensions() As String = {".tif", ".bmp", ".png", ".jpg", ".gif", ".jpeg", ".tiff"}
+                    If Array.IndexOf(valideextensions, extensionName) >= 0 Then
                         validflag = True
                     End If
                     fileName = Path.GetFileName(targetFileName)

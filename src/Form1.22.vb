@@ -46,16 +46,18 @@ Partial Public Class Form1
                         imgtest.Dispose()
                     Catch ex As Exception
                         Me.Cursor = Cursors.Default
+                        PictureBox2.Cursor = Cursors.Default
                         MessageBox.Show(filen & ": Cannot open file. Process aborted.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End Try
                     If pageNum > 1 Then
                         PictureBoxHelp.Refresh()
                         Me.Cursor = Cursors.Default
+                        PictureBox2.Cursor = Cursors.Default
                         MessageBox.Show(filen & ": Only single-page files are allowed. Use separatet function to split the multi-page files. Process aborted.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
-                    If ctr = filelist.GetUpperBound(0) > 99990 Then
+                    If ctr > filelist.GetUpperBound(0) Then
                         Exit For
                     End If
                     filelist(ctr) = filen
@@ -63,6 +65,7 @@ Partial Public Class Form1
                 Next
 
                 Me.Cursor = Cursors.Default
+                PictureBox2.Cursor = Cursors.Default
                 ' This trims the array to the files actually collected, so the sort and the append
                 ' loop see only real paths.
                 ReDim Preserve filelist(ctr - 1)
@@ -78,6 +81,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PictureBoxHelp.Refresh()
             Me.Cursor = Cursors.Default
+            PictureBox2.Cursor = Cursors.Default
             MessageBox.Show("Error encountered " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
 
@@ -383,7 +387,7 @@ Partial Public Class Form1
     Private Sub SetDefaultDrawingColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ColorDialog1.FullOpen = False
-        If ColorDialog1.ShowDialog Then
+        If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Colorlines = ColorDialog1.Color
         End If
 

@@ -40,11 +40,11 @@ Partial Public Class Form1
 
     Sub screenshot(ByVal sec As Integer)
 
-
+        Dim formleft As Integer
         Try
 
             'hide the form
-            Dim formleft As Integer = frmMain.Left
+            formleft = frmMain.Left
             ' Moving the form off screen keeps it out of the capture, and DoEvents lets the
             ' desktop repaint before the pixels are copied.
             frmMain.Left = -2000
@@ -98,6 +98,7 @@ Partial Public Class Form1
 
 
         Catch ex As Exception
+            frmMain.Left = formleft
             MessageBox.Show("Error", "Screen capture", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
@@ -284,7 +285,7 @@ Partial Public Class Form1
 
     Private Sub CheckBoxPan_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxPan.CheckedChanged
         Try
-            If Pointscrolllock.X = 0 And Pointscrolllock.X Then
+            If Pointscrolllock.X = 0 And Pointscrolllock.Y = 0 Then
             Else
                 Pointscrolllock.X = 0
                 Pointscrolllock.Y = 0

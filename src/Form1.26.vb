@@ -340,8 +340,6 @@ Partial Public Class Form1
                     srcrect = pagerect
                     If mousegesturekind = "borders1" Then
                         clearborders(srcrect, 1)
-                        ' The crop replaced img, so gt is tied to the new bitmap again.
-                        mouserebuildgt()
                     Else
                         clearborders(srcrect, 2)
                     End If

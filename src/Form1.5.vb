@@ -193,8 +193,6 @@ Partial Public Class Form1
 
             screenwidth = Screen.PrimaryScreen.Bounds.Width
             screenheight = Screen.PrimaryScreen.Bounds.Height
-            Me.Left = win_left
-            Me.Top = win_top
 
             ' Saved sizes are clamped to the screen. Example: width 50 on a 1366-wide screen gives
             ' min(1000, 1336) = 1000. Height 2000 on a 768-high screen gives 708.
@@ -202,8 +200,10 @@ Partial Public Class Form1
             If win_height < 100 Then win_height = screenheight - 60
             If win_height > screenheight - 60 Then win_height = screenheight - 60
             If win_width > screenwidth - 60 Then win_width = screenwidth - 60
-            If win_left < 0 Or win_left > -(screenworkingareawidth < 100) Then win_left = 0    ' - 5-15-2013
-            If win_top < 0 Or win_top > -(screenworkingareaheight < 100) Then win_top = 0
+            If win_left < 0 Or win_left > screenworkingareawidth - 100 Then win_left = 0    ' - 5-15-2013
+            If win_top < 0 Or win_top > screenworkingareaheight - 100 Then win_top = 0
+            Me.Left = win_left
+            Me.Top = win_top
 
 
             Try
@@ -317,7 +317,7 @@ Partial Public Class Form1
 
             ' This check must run before the pages folder is emptied below. Otherwise a running
             ' copy's backup pages would be deleted before it could save them.
-            If System.IO.Directory.GetFiles(tempfolderpages).GetUpperBound(0) > 0 Or File.Exists(file_instance) Then
+            If System.IO.Directory.GetFiles(tempfolderpages).Length > 0 Or File.Exists(file_instance) Then
 
 
                 Dim ctr As Integer = 0

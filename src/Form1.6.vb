@@ -78,6 +78,7 @@ Partial Public Class Form1
                         Dim myProcess As New Process()
                         myProcess.StartInfo.FileName = sourcefile
                         myProcess.Start()
+                        myProcess.Dispose()
                         myProcess = Nothing
                         Exit Sub
                     Catch

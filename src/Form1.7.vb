@@ -163,8 +163,9 @@ Partial Public Class Form1
                     encoder.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(frame))
                     encoder.Save(memstream)
                     img = New Bitmap(memstream)
-                    gt = Graphics.FromImage(img)
+                    ' getframe replaces img, so gt is made on the page it leaves.
                     getframe(0)
+                    gt = Graphics.FromImage(img)
                     sourcebits = Image.GetPixelFormatSize(img.PixelFormat)
                 Else
                     imgx.SelectActiveFrame(oFDimension, 0)
@@ -304,14 +305,13 @@ Partial Public Class Form1
         Application.DoEvents()
 
         Dim myfile As String
-        ' Empties tempfolderpages after each open.
+        ' Empties tempfolderpages after each open. Files that cannot be deleted are skipped.
         Dim dirinfo As String() = Directory.GetFiles(tempfolderpages, "*.*")
 
         For Each myfile In dirinfo
             Try
                 File.Delete(myfile)
             Catch ex As Exception
-                openfile2()
             End Try
         Next
 

@@ -682,7 +682,7 @@ Partial Public Class Form1
 
                 filename_print = filename
                 ' Image.FromFile keeps the file open until the image is disposed. It is disposed
-                ' after the last page or on error.
+                ' after the last page, on error or when the print dialog is cancelled.
                 img_print = CType(Image.FromFile(filename), Bitmap)
                 oFDimension = New FrameDimension(img_print.FrameDimensionsList(0))
                 pgs_print = img_print.GetFrameCount(oFDimension)
@@ -698,7 +698,7 @@ Partial Public Class Form1
                 PrintDocument1.PrinterSettings.FromPage = 1
                 PrintDocument1.PrinterSettings.ToPage = pgs_print
                 PrintDocument1.PrinterSettings.MinimumPage = 1
-                PrintDocument1.PrinterSettings.MaximumPage = pgs_print + 1
+                PrintDocument1.PrinterSettings.MaximumPage = pgs_print
                 PrintDocument1.PrinterSettings.Copies = 1
 
 
@@ -713,6 +713,9 @@ Partial Public Class Form1
                 If PrintDialog1.ShowDialog() = DialogResult.OK Then
                     PrintDocument1.Print()
 
+                Else
+                    img_print.Dispose()
+                    img_print = Nothing
                 End If
 
             End If
@@ -901,6 +904,7 @@ Partial Public Class Form1
 
 
             e.Graphics.DrawImage(CType(pg_image, Image), rec)
+            pg_image.Dispose()
 
             e.HasMorePages = False
 

@@ -790,9 +790,9 @@ Partial Public Class Form1
             Else
                 ' More than three overlapping markups are not cycled; this path also returns 0.
                 If MessageBox.Show("There are too many layers of objects. The latest additions must be deleted. OK to delete now?", "Items", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    For a = 4 To markuphits.GetUpperBound(0) - 1
+                    For a = 4 To markuphits.GetUpperBound(0)
                         Try
-                            deletecurrentitem(a)
+                            deletecurrentitem(markuphits(a))
                         Catch ex1
                         End Try
                     Next

@@ -107,6 +107,7 @@ Public Class FormBarcode
 		Catch ex As Exception
 
 		End Try
+		frmAsc.Dispose()
 	End Sub
 
 End Class

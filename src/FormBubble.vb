@@ -255,7 +255,6 @@ Public Class FormBubble
 
             Catch ex As Exception
                 MessageBox.Show("Error encountered", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                mCount = mCount - 1
                 Exit Sub
             End Try
         End If

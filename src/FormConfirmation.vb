@@ -9,7 +9,8 @@ Public Class FormConfirmation
         p1 = Nothing
         p2 = Nothing
 
-        ' Needs at least one point in linepath.
+        ' With nothing drawn yet there is nothing to close.
+        If linepath.PointCount = 0 Then Exit Sub
         Dim j As Int32 = linepath.PointCount - 1
         p1.X = linepath.PathPoints(j).X
         p1.Y = linepath.PathPoints(j).Y
@@ -19,7 +20,7 @@ Public Class FormConfirmation
 
         ' If the end is more than 10 pixels from the start on either axis, a new leg bridges the
         ' gap; otherwise the last leg is dropped and the new end is joined to the start, so a near
-        ' miss snaps onto the starting point.
+        ' miss snaps onto the starting point. A single leg has no earlier end to join, so it stays.
         If Math.Abs(p1.X - p2.X) > 10 Or Math.Abs(p1.Y - p2.Y) > 10 Then
             linepath.AddLine(p1, p2)
             frmMain.PictureBox2.Refresh()
@@ -33,7 +34,7 @@ Public Class FormConfirmation
             Catch ex As Exception
 
             End Try
-        Else
+        ElseIf linepath.PointCount > 2 Then
 
             undo()
             Application.DoEvents()
@@ -205,8 +206,9 @@ Public Class FormConfirmation
                 p2.Y = linepath.PathPoints(p + 1).Y
                 gp.AddLine(p1.X, p1.Y, p2.X, p2.Y)
             Next
-            linepath = New System.Drawing.Drawing2D.GraphicsPath
+            linepath.Dispose()
             linepath = gp.Clone
+            gp.Dispose()
             frmMain.PictureBox2.Refresh()
             gpb.DrawPath(New Pen(Color.DarkRed, 3), linepath)
             frmConfirmation.ButtonConfirmClose.Enabled = True

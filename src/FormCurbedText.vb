@@ -145,6 +145,7 @@ Public Class FormCurbedText
         Catch ex As Exception
 
         End Try
+        ascii.Dispose()
 
     End Sub
 End Class

@@ -48,10 +48,11 @@ Public Class FormJPEG
     End Sub
 
     Private Sub ComboBoxJPEG_SelectedIndexChanged(sender As Object, ByVal e As System.EventArgs) Handles ComboBoxJPEG.SelectedIndexChanged
-        ' Not asking again is offered only for 60 and above; a lower pick also clears any
-        ' remembered value.
+        ' Not asking again is offered only for 60 and above, and such a pick replaces the
+        ' remembered value while the box is checked; a lower pick also clears any remembered value.
         If ComboBoxJPEG.SelectedItem >= 60 Then
             CheckBoxNoShowAgain.Enabled = True
+            If CheckBoxNoShowAgain.Checked Then JPEGnoshowagain = CInt(ComboBoxJPEG.SelectedItem)
         Else
             CheckBoxNoShowAgain.Enabled = False
             JPEGnoshowagain = 0

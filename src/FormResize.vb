@@ -214,10 +214,10 @@ Public Class FormResize
                 frmtextinput.LabelEdit.Text = "Edit"
                 frmtextinput.ButtonHelp.Visible = False
                 frmtextinput.TextBox1.ForeColor = mColors(currentitem)
-                ' Stored font sizes are scaled to the image resolution, and the edit box shows
-                ' them per 100 dpi, e.g. 36 at 300 dpi shows as 12. Curved text below gets the
-                ' stored font unscaled.
-                frmtextinput.TextBox1.Font = New Font(mFonts(currentitem).Name, mFonts(currentitem).Size / img.HorizontalResolution * 100, mFonts(currentitem).Style)
+                ' Stored font sizes are scaled by the whole-number factor of the image resolution
+                ' per 100 dpi, and the edit box shows them unscaled, e.g. 36 at 300 dpi shows as
+                ' 12. Curved text below gets the stored font unscaled.
+                frmtextinput.TextBox1.Font = New Font(mFonts(currentitem).Name, mFonts(currentitem).Size / CInt(img.HorizontalResolution / 100), mFonts(currentitem).Style)
                 frmtextinput.Left = CInt(frmMain.Left + 10.0F)
                 frmtextinput.Top = frmMain.Top + 150
                 frmtextinput.TopMost = True
@@ -682,7 +682,7 @@ Public Class FormResize
                         ' divided by the bend's size, falls below 4. For a 200 px chord, -50 still
                         ' allows more (200/50 = 4) and -52 disables it.
                         mArray(currentitem, 13) -= 2
-                        If -ilength / mArray(currentitem, 13) < 4 Then
+                        If mArray(currentitem, 13) < 0 And -ilength / mArray(currentitem, 13) < 4 Then
                             ButtonBendMinus.Enabled = False
                             ButtonBendPlus.Enabled = True
                         Else
@@ -795,7 +795,9 @@ Public Class FormResize
                     mImage(currentitem).MakeTransparent(Color.White)
                     mArray(currentitem, 8) = 1
                 Else
+                    Dim oldimage As Bitmap = mImage(currentitem)
                     mImage(currentitem) = CType(mImagebackup(currentitem).Clone, System.Drawing.Bitmap)
+                    oldimage.Dispose()
                     mArray(currentitem, 8) = 0
                 End If
             Else
@@ -823,12 +825,12 @@ Public Class FormResize
     End Sub
 
     ''' <summary>
-    ''' When the item at mCount is kind 4, Plus always widens through runB3. Otherwise, with the
+    ''' When the selected item is kind 4, Plus always widens through runB3. Otherwise, with the
     ''' second size row hidden, this button does the runB12 growth, which is proportional for
     ''' images; with the row shown, it widens.
     ''' </summary>
     Private Sub ButtonSizePlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSizePlus.Click
-        If mArray(mCount, 3) = 4 Then
+        If mArray(currentitem, 3) = 4 Then
             runB3()
             Exit Sub
         End If
@@ -843,7 +845,7 @@ Public Class FormResize
     ''' Same routing as Plus, to runB9 or runB6.
     ''' </summary>
     Private Sub ButtonSizeMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSizeMinus.Click
-        If mArray(mCount, 3) = 4 Then
+        If mArray(currentitem, 3) = 4 Then
             runB9()
             Exit Sub
         End If

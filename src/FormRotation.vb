@@ -144,7 +144,7 @@ Public Class FormRotation
     End Sub
     Private g_rotation As Graphics
     Private g_rotation2 As Graphics
-    Private fixpt As Point
+    Private fixpt As New Point(80, 80)
     Private pt As Point
     Private pn As Pen
     Private pnx As Pen
@@ -346,6 +346,9 @@ Public Class FormRotation
         Dim f As New Font("Arial", 10)
         Dim format As New StringFormat
         format.Alignment = StringAlignment.Center
+        b.Dispose()
+        f.Dispose()
+        format.Dispose()
 
         Dim hyp, ZZ As Single
         Dim X1, Y1 As Single

@@ -171,6 +171,9 @@ Public Class FormSetup
                 AppD = TextBox4.Text
                 AppE = TextBox5.Text
                 frmMain.LinkToOtherApplicationsToolStripMenuItem.Enabled = True
+            Else
+                AppA = "" : AppB = "" : AppC = "" : AppD = "" : AppE = ""
+                frmMain.LinkToOtherApplicationsToolStripMenuItem.Enabled = False
             End If
             SizeMode = ListBoxSizeMode.SelectedIndex + 1
             LineThickness = ListBoxThickness.SelectedItem

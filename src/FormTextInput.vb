@@ -150,9 +150,8 @@ Public Class FormTextInput
                 Dim rectAnnot = New Rectangle(CInt(rectFAnnot.X), CInt(rectFAnnot.Y), CInt(sizefAnnot.Width * mWidth), CInt(sizefAnnot.Height * mWidth))
                 mPaths(currentitem) = New Drawing2D.GraphicsPath
                 mPaths(currentitem).AddRectangle(rectAnnot)
-                ' Unlike the rectangle, the font is scaled by the unrounded ratio. At 150 dpi the
-                ' font grows ×1.5 while the box grows ×2.
-                mFonts(currentitem) = New Drawing.Font(fnt2.Name, fnt2.Size * img.HorizontalResolution / 100, fnt2.Style)
+                ' The font is scaled by the same rounded factor as the box, as for new notes.
+                mFonts(currentitem) = New Drawing.Font(fnt2.Name, fnt2.Size * mWidth, fnt2.Style)
                 ' Edits take the shared ColorText, while new notes take the text box colour.
                 mColors(currentitem) = ColorText
                 Me.Close()

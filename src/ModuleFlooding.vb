@@ -63,7 +63,10 @@ Module ModuleFlooding
 
             ' Bits must be unlocked before the bitmap is cloned or disposed.
             bmap.UnlockBits(bmData)
+            Dim oldimg As Bitmap = img
             img = CType(bmap.Clone(), Bitmap)
+            If Not gt Is Nothing Then gt.Dispose()
+            oldimg.Dispose()
             img.SetResolution(wd, ht)
             ' gt drew on the old img, so it is rebuilt on the replacement.
             gt = Graphics.FromImage(img)
@@ -98,6 +101,9 @@ Module ModuleFlooding
             temp_hdc = CreateCompatibleDC(dc)
 
             himg = img.GetHbitmap
+            ' The colour under pt is read from this GDI copy, the one that is filled: GetHbitmap
+            ' lays translucent pixels over a background, so img's own pixel can differ from it.
+            Dim gdicopy As Bitmap = Image.FromHbitmap(himg)
 
             ' GetHbitmap makes a GDI copy of img. The fill is drawn on that copy, not on img
             ' itself.
@@ -114,7 +120,8 @@ Module ModuleFlooding
 
             Dim col As Color
 
-            col = img.GetPixel(pt.X, pt.Y)
+            col = gdicopy.GetPixel(pt.X, pt.Y)
+            gdicopy.Dispose()
 
             Dim crergb As Integer
 
@@ -133,7 +140,9 @@ Module ModuleFlooding
             DeleteObject(ptr)
             ' The copy is made before himg is deleted, because the image built from the handle
             ' needs it.
-            img = CType(Image.FromHbitmap(himg).Clone(), Bitmap)
+            Dim hbmp As Bitmap = Image.FromHbitmap(himg)
+            img = CType(hbmp.Clone(), Bitmap)
+            hbmp.Dispose()
             img.SetResolution(wd, ht)
 
             i = DeleteObject(himg)

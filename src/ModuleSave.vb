@@ -580,12 +580,13 @@ Module ModuleSave
                     Return -1
                 End Try
             End Try
+            File.Delete(tempfilex1)
 
 
             Return 0
         Catch ex As Exception
-            ' Any other failure releases the images and returns -1. outputfile is untouched,
-            ' because the copy happens only at the end.
+            ' Any other failure releases the images and the stream and returns -1. outputfile is
+            ' untouched, because the copy happens only at the end.
             frmMain.Cursor = Cursors.Default
             If Not imgbackup Is Nothing Then
                 imgbackup.Dispose()
@@ -605,6 +606,11 @@ Module ModuleSave
             If Not ImgToMerge Is Nothing Then
                 ImgToMerge.Dispose()
                 ImgToMerge = Nothing
+            End If
+
+            If Not fs Is Nothing Then
+                fs.Dispose()
+                fs = Nothing
             End If
         End Try
         Return -1
@@ -674,9 +680,10 @@ Module ModuleSave
                         Else
                             quality1 = JPEGnoshowagain
                         End If
-                        ' A quality of 0 from the dialog ends the function without saving.
+                        ' A quality of 0 from the dialog is a cancel: nothing is saved.
                         If quality1 = 0 Then
-                            Exit Function
+                            imgout.Dispose()
+                            Return -1
                         End If
                         ' Values outside 5 to 100 use the encoder's default quality. Inside that
                         ' range the value is passed as the JPEG Quality parameter, so 80 gives

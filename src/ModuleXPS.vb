@@ -69,6 +69,7 @@ Module ModuleXPS
                 ' out white.
                 If Not mono Then
                     Dim objImageClone As Bitmap = CType(myframe.Clone(), Bitmap)
+                    myframe.Dispose()
                     myframe = New Bitmap(objImageClone.Width, objImageClone.Height, PixelFormat.Format24bppRgb)
 
                     ' Draws the image to the output
@@ -156,6 +157,8 @@ Module ModuleXPS
                 End Try
             End If
 
+            If Not myframe Is Nothing Then myframe.Dispose() : myframe = Nothing
+            If Not myframe2 Is Nothing Then myframe2.Dispose() : myframe2 = Nothing
             document.Close()
             document = Nothing
             frmMain.PictureBox2.Cursor = Cursors.Default

@@ -191,7 +191,32 @@ Public Class MarkupMenuTests
         Assert.Equal("COPY", textrecall2)
         Assert.Equal("PAID", textrecall3)
         Assert.Equal("AB", textrecall4)
+        ' A stamp of three lines prints each line one line skip below the last.
+        Dialogs.Answer("FormBarcode", TypeAndOK("PAID" & vbCrLf & "IN" & vbCrLf & "FULL", "ButtonOK"))
+        Markup(frmMain.StampBarcode1)
+        Dim tops As List(Of Integer) = LineTops(mImage(5))
+        Assert.Equal(3, tops.Count)
+        Assert.InRange(tops(2) - tops(1) - (tops(1) - tops(0)), -2, 2)
     End Sub
+
+    ''' <summary>The first rows of the runs of rows with black ink across the middle of a stamp,
+    ''' leaving out its frame.</summary>
+    Shared Function LineTops(ByVal b As Bitmap) As List(Of Integer)
+        Dim tops As New List(Of Integer)
+        Dim inked = Function(y As Integer) Enumerable.Range(b.Width \ 6, b.Width * 2 \ 3).Any(Function(x) b.GetPixel(x, y).A > 128 AndAlso b.GetPixel(x, y).R < 100)
+        Dim y0 As Integer = 0
+        Do Until inked(y0)
+            y0 += 1
+        Loop
+        Do While inked(y0)
+            y0 += 1
+        Loop
+        For y As Integer = y0 + 1 To b.Height - 1
+            If inked(y) AndAlso Not inked(y - 1) Then tops.Add(y)
+        Next
+        If inked(b.Height - 1) Then tops.RemoveAt(tops.Count - 1)
+        Return tops
+    End Function
 
     <Fact>
     Public Sub Curved_text_is_inserted()
@@ -316,6 +341,16 @@ Public Class MarkupMenuTests
         Dialogs.Answer("FormRotation", Dialogs.Click("Button90"))
         frmresize.ButtonRotate.PerformClick()
         Assert.Equal(90, mArray(1, 2))
+        ' A click on the dial 50 pixels above its centre (80, 80) turns the text to 270 degrees.
+        Dialogs.Answer("FormRotation", Sub(f)
+                                            Dim dial As Control = f.Controls.Find("RotationPicture2", True)(0)
+                                            For Each kind In {"OnMouseDown", "OnMouseUp"}
+                                                GetType(Control).GetMethod(kind, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dial,
+                                                    {New MouseEventArgs(MouseButtons.Left, 1, 80, 30, 0)})
+                                            Next
+                                        End Sub)
+        frmresize.ButtonRotate.PerformClick()
+        Assert.Equal(270, mArray(1, 2))
         frmresize.ButtonClose.PerformClick()
         Assert.False(frmresize.Visible)
 
@@ -360,6 +395,41 @@ Public Class MarkupMenuTests
         Dialogs.Answer("Color", ChooseColor(Color.FromArgb(255, 0, 128, 0)))
         frmresize.ButtonColor.PerformClick()
         Assert.Equal(Color.FromArgb(255, 0, 128, 0).ToArgb, mColors(4).ToArgb)
+        frmresize.ButtonClose.PerformClick()
+
+        ' Plus follows the selected item's kind: after an arrow is drawn, the balloon still grows
+        ' in both directions.
+        Markup(frmMain.DrawArrow)
+        Drag(New Point(50, 300), New Point(300, 300))
+        Assert.Equal(4.0F, mArray(5, 3))
+        currentitem = 2
+        frmMain.openResizeForm()
+        Dim h As Single = Bounds(2).Height
+        frmresize.ButtonSizePlus.PerformClick()
+        Assert.True(Bounds(2).Height > h)
+        frmresize.ButtonClose.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Editing_a_note_keeps_its_font_and_box()
+        AppHost.Run(AddressOf Editing_a_note_keeps_its_font_and_box_steps)
+    End Sub
+    Shared Sub Editing_a_note_keeps_its_font_and_box_steps()
+        Dim page As Bitmap = Pages.Page(1200, 900)
+        page.SetResolution(150, 150)
+        Pages.Open(Pages.Save("markup-note150.tif", page, page))
+        operationtype = ""
+        AddText("Note")
+        frmtextinput.ButtonClose.PerformClick()
+        Dim size As Single = mFonts(1).Size
+        Dim box As RectangleF = Bounds(1)
+        currentitem = 1
+        frmMain.openResizeForm()
+        Dialogs.Answer("FormTextInput", Dialogs.Click("ButtonOK"))
+        frmresize.ButtonText.PerformClick()
+        Assert.Contains("FormTextInput", Dialogs.Seen)
+        Assert.Equal(size, mFonts(1).Size)
+        Assert.Equal(box, Bounds(1))
         frmresize.ButtonClose.PerformClick()
     End Sub
     <Fact>

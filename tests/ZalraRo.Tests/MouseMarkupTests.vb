@@ -183,6 +183,20 @@ Public Class MouseMarkupTests
     Shared Sub Path_steps()
         FreshPage()
         Markup(frmMain.DrawIrregular)
+        ' Undo enables Close again; with one leg that ends near its start, or with nothing left,
+        ' there is nothing to join.
+        Click(2000, 3200)
+        Click(2010, 3200)
+        Click(2600, 3800)
+        frmConfirmation.Buttonundo.PerformClick()
+        Assert.True(frmConfirmation.ButtonConfirmClose.Enabled)
+        frmConfirmation.ButtonConfirmClose.PerformClick()
+        Assert.Equal(2, linepath.PointCount)
+        frmConfirmation.Buttonundo.PerformClick()
+        frmConfirmation.ButtonConfirmClose.PerformClick()
+        Assert.Equal(0, linepath.PointCount)
+        frmConfirmation.ButtonConfirmCancel.PerformClick()
+        Markup(frmMain.DrawIrregular)
         Click(2000, 3200)
         Click(2600, 3200)
         Click(2600, 3800)
@@ -221,6 +235,31 @@ Public Class MouseMarkupTests
         Click(600, 3400)
         Assert.Equal(0, currentitem)
         Assert.False(frmresize.Visible)
+        frmMain.clearscreen()
+    End Sub
+
+    <Fact>
+    Public Sub Click_on_more_than_three_layers_deletes_the_newest_items_hit()
+        AppHost.Run(AddressOf Layers_steps)
+    End Sub
+    Shared Sub Layers_steps()
+        FreshPage()
+        Dim redact = Sub(x As Integer, y As Integer)
+                         Markup(frmMain.RectangleToolStripMenuItem)
+                         Drag(x, y, x + 400, y + 400)
+                     End Sub
+        redact(400, 2400)
+        redact(2400, 2400)
+        For i As Integer = 0 To 4
+            redact(1400 + 40 * i, 3000)
+        Next
+        frmMain.clearscreen()
+        Assert.Equal(7, mCount)
+        Dialogs.Answer("Items", Press("Yes"))
+        Click(1700, 3200)
+        Assert.Contains("Items", Dialogs.Seen)
+        ' Items 3 to 7 lie under the click: the fourth and fifth of them go, the others stay.
+        Assert.Equal({True, True, True, True, True, False, False}, Enumerable.Range(1, 7).Select(Function(i) mvalidate(i)).ToArray())
         frmMain.clearscreen()
     End Sub
 
@@ -271,6 +310,48 @@ Public Class MouseMarkupTests
         Assert.InRange(last.X, 2400 + 30 * Ratio() - 3, 2400 + 30 * Ratio() + 3)
         Assert.InRange(last.Y, 3200 - 20 * Ratio() - 3, 3200 - 20 * Ratio() + 3)
         Near(New RectangleF(800, 2400, 0, 0), New RectangleF(mPaths(1).PathPoints(0), New SizeF(0, 0)))
+        frmMain.clearscreen()
+    End Sub
+
+    ''' <summary>A pixel within d of (x, y) on the page is not white.</summary>
+    Shared Function Inked(ByVal x As Integer, ByVal y As Integer, ByVal d As Integer) As Boolean
+        For j As Integer = y - d To y + d
+            For i As Integer = x - d To x + d
+                If img.GetPixel(i, j).ToArgb <> Color.White.ToArgb Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub Bent_line_runs_from_end_to_end_on_screen_and_burnt_in()
+        AppHost.Run(AddressOf Bent_line_steps)
+    End Sub
+    Shared Sub Bent_line_steps()
+        FreshPage()
+        Markup(frmMain.Drawlines)
+        Drag(1400, 2000, 1800, 2000)
+        frmMain.clearscreen()
+        Click(1600, 2000)
+        Assert.Equal(1, currentitem)
+        ' Minus bends the line to the other side: -50 is a bow of 50 display pixels.
+        For i As Integer = 1 To 25
+            frmresize.ButtonBendMinus.PerformClick()
+        Next
+        Assert.Equal(-50.0F, mArray(1, 13))
+        Dim bow As Single = 50 * Ratio()
+        Using g As Graphics = frmMain.PictureBox2.CreateGraphics()
+            Dim arc As RectangleF = mRegions(1).GetBounds(g)
+            Assert.InRange(arc.Left, 1400 - 12, 1400 + 12)
+            Assert.InRange(arc.Right, 1800 - 12, 1800 + 12)
+            Assert.InRange(arc.Height, bow - 12, bow + 12)
+        End Using
+        frmMain.clearscreen()
+        Markup(frmMain.Executemarkups)
+        Assert.True(Inked(1400, 2000, 4))
+        Assert.True(Inked(1800, 2000, 4))
+        Assert.True(Inked(1600, CInt(2000 + bow), 4))
+        Assert.False(Inked(1600, 2000, 4))
         frmMain.clearscreen()
     End Sub
 
@@ -354,6 +435,12 @@ Public Class MouseMarkupTests
         Assert.Equal(Color.White.ToArgb, img.GetPixel(2200, 3000).ToArgb)
         Assert.Equal(highlightcolor.ToArgb, img.GetPixel(1400, 700).ToArgb)
         Assert.Equal(Color.Black.ToArgb, img.GetPixel(800, 700).ToArgb)
+        ' Text is looked for on the highlight's middle row: white there, though the bar fills the
+        ' row at (top + height) / 2, so the page shows through the full colour.
+        Markup(frmMain.ToolStripMenuItem1)
+        Drag(450, 1400, 1150, 1800)
+        Markup(frmMain.Executemarkups)
+        Assert.Equal(highlightcolor.ToArgb, img.GetPixel(800, 1600).ToArgb)
         frmMain.clearscreen()
     End Sub
 End Class

@@ -72,6 +72,12 @@ Public Class MouseToolTests
         Assert.Equal(dpi, img.HorizontalResolution)
         Assert.True(Black(img.GetPixel(15, 15)))
         Assert.True(White(img.GetPixel(150, 100)))
+        ' Later edits reach the cropped page: Clean borders whitens the bar outside its outline.
+        Dialogs.Answer("FormKeep", Dialogs.Tagged("accept"))
+        frmMain.CleanToolStripMenuItem.PerformClick()
+        Drag(20, 20, 190, 140)
+        Assert.True(White(img.GetPixel(15, 15)))
+        Assert.True(Black(img.GetPixel(30, 30)))
     End Sub
 
     <Fact>
@@ -90,6 +96,19 @@ Public Class MouseToolTests
         Assert.Equal(New Size(400, 300), img.Size)
         Assert.True(White(img.GetPixel(200, 5)))
         Assert.True(Black(img.GetPixel(60, 50)))
+        ' The first page of a TIFF read through the frame decoder is the one it cleans.
+        Dim was As Boolean = syscompatible
+        syscompatible = True
+        Try
+            Pages.Open(Pages.Save("clean.tif", Pages.Page(400, 300), Pages.Page(400, 300)))
+            Assert.True(TiffdecoderON)
+            Dialogs.Answer("FormKeep", Dialogs.Tagged("accept"))
+            frmMain.CleanToolStripMenuItem.PerformClick()
+            Drag(100, 60, 380, 280)
+            Assert.True(White(img.GetPixel(60, 50)))
+        Finally
+            syscompatible = was
+        End Try
     End Sub
 
     ''' <summary>Mean row of the black pixels in a column.</summary>

@@ -132,11 +132,15 @@ Public Class SaveAndPrintTests
             AssertPage(Path.Combine(dir, "q" & q & ".jpg"), ImageFormat.Jpeg, 320, 240)
         Next
         Assert.True(New FileInfo(Path.Combine(dir, "q50.jpg")).Length < New FileInfo(Path.Combine(dir, "q100.jpg")).Length)
-        ' Close on FormJPEG writes nothing.
+        ' Close on FormJPEG writes nothing, and the file is not reported saved.
+        filesaved = False
         Dialogs.Answer("Save As", ChooseFile(Path.Combine(dir, "closed.jpg")))
         Dialogs.Answer("FormJPEG", Press("Close"))
+        Dialogs.Answer("Save", Press("OK"))
         frmMain.SaveToolStrip.PerformClick()
         Assert.False(File.Exists(Path.Combine(dir, "closed.jpg")))
+        Assert.Contains("Save", Dialogs.Seen)
+        Assert.False(filesaved)
     End Sub
 
     <Fact>
