@@ -430,7 +430,6 @@ Partial Public Class Form1
 		printimage(currentfile)
 	End Sub
 	Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-		Dim pageresult As Integer
 		Select Case e.KeyCode
 			Case Keys.Escape
 				clearscreen()
@@ -440,13 +439,13 @@ Partial Public Class Form1
 				If nrpages > 1 Then
 					openpage(currentpage - 1, False)
 				Else
-					pageresult = frmMain.NextPrior(-1)
+					frmMain.NextPrior(-1)
 				End If
 			Case Keys.PageDown
 				If nrpages > 1 Then
 					openpage(currentpage + 1, False)
 				Else
-					pageresult = frmMain.NextPrior(1)
+					frmMain.NextPrior(1)
 				End If
 			Case Keys.End
 				If nrpages > 1 Then
@@ -458,19 +457,19 @@ Partial Public Class Form1
 				End If
 			Case Keys.Left
 				If e.Control Then
-					pageresult = frmMain.openpage(currentpage - 1, False)
+					frmMain.openpage(currentpage - 1, False)
 				End If
 			Case Keys.Up
 				If e.Control Then
-					pageresult = frmMain.NextPrior(-1)
+					frmMain.NextPrior(-1)
 				End If
 			Case Keys.Right
 				If e.Control Then
-					pageresult = frmMain.openpage(currentpage + 1, False)
+					frmMain.openpage(currentpage + 1, False)
 				End If
 			Case Keys.Down
 				If e.Control Then
-					pageresult = frmMain.NextPrior(1)
+					frmMain.NextPrior(1)
 				End If
 			Case Keys.Delete
 				If e.Control Then frmMain.deletecurrentitem(mCount)
@@ -545,9 +544,7 @@ Partial Public Class Form1
 		End Try
 		If File.Exists(file_instance) Then File.Delete(file_instance)
 		Try
-			Dim tf As String
-			tf = System.IO.Path.GetTempPath()
-			Dim errfile As String = tf & IO.Path.DirectorySeparatorChar & "errorlog.txt"
+			Dim errfile As String = System.IO.Path.GetTempPath() & IO.Path.DirectorySeparatorChar & "errorlog.txt"
 			' Only the length of the log is read, and it is deleted when it is over 1000 bytes. A
 			' missing log throws and is ignored.
 			Dim myStream As New FileStream(errfile, FileMode.Open, FileAccess.Read)

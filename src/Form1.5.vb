@@ -136,9 +136,7 @@ Partial Public Class Form1
             Try
                 ' The menu item is enabled when any of the five entries is non-empty. It is never
                 ' disabled here.
-                Dim sss As String = String.Concat(AppA, AppB, AppC, AppD, AppE)
-
-                If sss <> "" Then
+                If String.Concat(AppA, AppB, AppC, AppD, AppE) <> "" Then
                     LinkToOtherApplicationsToolStripMenuItem.Enabled = True
                 End If
             Catch ex As Exception
@@ -303,8 +301,7 @@ Partial Public Class Form1
             gpb.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             drawingpen = New Pen(Color.FromArgb(255, 112, 0, 0), 2)
-            Dim dashStyle As System.Drawing.Drawing2D.DashStyle = Drawing2D.DashStyle.Dot
-            drawingpen.DashStyle = dashStyle
+            drawingpen.DashStyle = Drawing2D.DashStyle.Dot
 
             ' Leftover temp files are cleared at each start. Files that cannot be deleted are
             ' skipped.
@@ -345,8 +342,7 @@ Partial Public Class Form1
             If syscompatible = False Then checksyscompatibility()
 
             ' Metric regions use a factor of 2.54. All others use 1.
-            Dim oRegionInfo As RegionInfo = RegionInfo.CurrentRegion
-            If oRegionInfo.IsMetric Then
+            If RegionInfo.CurrentRegion.IsMetric Then
                 cm = 2.54
             Else
                 cm = 1

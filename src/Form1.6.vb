@@ -97,10 +97,9 @@ Partial Public Class Form1
                     result = openfile2()
                     currentnextprior = 0
                     Try
-                        Dim kcount As Integer = arrayfiles.GetUpperBound(0)
                         ' After a plain open, the list is cut to one element. If arrayfiles was
                         ' never allocated, GetUpperBound throws and the error is ignored.
-                        If kcount > 0 Then ReDim arrayfiles(0)
+                        If arrayfiles.GetUpperBound(0) > 0 Then ReDim arrayfiles(0)
                     Catch exf As Exception
                     End Try
                 Catch ex As Exception

@@ -125,9 +125,7 @@ Partial Public Class Form1
                         ' With BitmapCacheOption.None the decoder reads frames from the stream on
                         ' demand, so bitmapStream must stay open while TiffDecoder is in use.
                         bitmapStream = New FileStream(tempsourcefileB, FileMode.Open)
-                        Dim iBitmapCreateOptions As BitmapCreateOptions = BitmapCreateOptions.None
-                        Dim iBitmapCacheOption As BitmapCacheOption = BitmapCacheOption.None
-                        TiffDecoder = New System.Windows.Media.Imaging.TiffBitmapDecoder(bitmapStream, iBitmapCreateOptions, iBitmapCacheOption)
+                        TiffDecoder = New System.Windows.Media.Imaging.TiffBitmapDecoder(bitmapStream, BitmapCreateOptions.None, BitmapCacheOption.None)
                         TiffdecoderON = True
 
                     Catch ex As Exception
@@ -306,9 +304,7 @@ Partial Public Class Form1
 
         Dim myfile As String
         ' Empties tempfolderpages after each open. Files that cannot be deleted are skipped.
-        Dim dirinfo As String() = Directory.GetFiles(tempfolderpages, "*.*")
-
-        For Each myfile In dirinfo
+        For Each myfile In Directory.GetFiles(tempfolderpages, "*.*")
             Try
                 File.Delete(myfile)
             Catch ex As Exception

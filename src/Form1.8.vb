@@ -54,9 +54,6 @@ Partial Public Class Form1
             PanelThumbnails.Visible = True
 
 
-            Dim save_startpage As Integer = startpage
-
-
             ' startpage is one-based here. VScrollBar3.Value holds the zero-based index of the
             ' page in the first slot.
             If startpage > 0 Then startpage = startpage - 1
@@ -162,7 +159,7 @@ Partial Public Class Form1
                     Case 0
 
                         If Not thumbs(startpage + x) Is Nothing Then
-                            Page1.Image = CType(thumbs(startpage + x), Image)
+                            Page1.Image = thumbs(startpage + x)
                         Else
                             Page1.Image = bmp2.GetThumbnailImage(cw, ch, Nothing, Nothing)
                             thumbs(startpage + x) = CType(Page1.Image, Bitmap)
@@ -177,7 +174,7 @@ Partial Public Class Form1
                     Case 1
 
                         If Not thumbs(startpage + x) Is Nothing Then
-                            Page2.Image = CType(thumbs(startpage + x), Image)
+                            Page2.Image = thumbs(startpage + x)
                         Else
                             Page2.Image = bmp2.GetThumbnailImage(cw, ch, Nothing, Nothing)
 
@@ -197,7 +194,7 @@ Partial Public Class Form1
 
 
                         If Not thumbs(startpage + x) Is Nothing Then
-                            Page3.Image = CType(thumbs(startpage + x), Image)
+                            Page3.Image = thumbs(startpage + x)
                         Else
 
                             Page3.Image = bmp2.GetThumbnailImage(cw, ch, Nothing, Nothing)
@@ -216,7 +213,7 @@ Partial Public Class Form1
                     Case 3
 
                         If Not thumbs(startpage + x) Is Nothing Then
-                            Page4.Image = CType(thumbs(startpage + x), Image)
+                            Page4.Image = thumbs(startpage + x)
                         Else
                             Page4.Image = bmp2.GetThumbnailImage(cw, ch, Nothing, Nothing)
                             thumbs(startpage + x) = CType(Page4.Image, Bitmap)
@@ -232,7 +229,7 @@ Partial Public Class Form1
                     Case 4
 
                         If Not thumbs(startpage + x) Is Nothing Then
-                            Page5.Image = CType(thumbs(startpage + x), Image)
+                            Page5.Image = thumbs(startpage + x)
                         Else
 
                             Page5.Image = bmp2.GetThumbnailImage(cw, ch, Nothing, Nothing)
@@ -772,9 +769,8 @@ Partial Public Class Form1
 
 
             Dim file As New FileInfo(filename_print)
-            Dim strFileName As String = file.FullName()
             ' Pass the file name to the PrintDocument object.
-            PrintDocument1.DocumentName = strFileName
+            PrintDocument1.DocumentName = file.FullName()
 
             If print_copies = 0 Then print_copies = 1
 
@@ -903,7 +899,7 @@ Partial Public Class Form1
             description = "x4"
 
 
-            e.Graphics.DrawImage(CType(pg_image, Image), rec)
+            e.Graphics.DrawImage(pg_image, rec)
             pg_image.Dispose()
 
             e.HasMorePages = False
@@ -1053,7 +1049,7 @@ Partial Public Class Form1
             description = "d"
 
             Dim rec As New Rectangle(0, 0, pmwidth * yres, pmheight * yres)
-            e.Graphics.DrawImage(CType(pg_image, Image), rec)
+            e.Graphics.DrawImage(pg_image, rec)
 
             description = "e"
 

@@ -78,7 +78,6 @@ Partial Public Class Form1
 
             'meth -1 = 100% reset
 
-            Dim mdk As Keys
             Dim previoussize As String
             Dim zoomfactor As Single
             Dim tempsize As String
@@ -96,7 +95,6 @@ Partial Public Class Form1
             ' zoom-out steps halve it (1.189207^4 ≈ 2.0).
             zoomfactor = 1.189207
 
-            mdk = System.Windows.Forms.Control.ModifierKeys
             previoussize = displaysize
 
 
