@@ -452,7 +452,7 @@ Partial Public Class Form1
                             ' 200-unit chord with a stored value of 25 and ratiox 2 gives a height
                             ' of 50 and radius2 = (100*100 + 50*50) / 100 = 125.
                             Dim radius2 As Integer = CInt(((i_length_path / 2) * (i_length_path / 2) + (_radius * _radius)) / (_radius * 2))
-                            Dim anglearc As Single = CInt(radius2 * 2)
+                            Dim anglearc As Single = radius2 * 2
                             ' The sweep passed to AddArc is twice the half-angle whose cosine is
                             ' (radius2 - height) / radius2. In the same example, acos(75/125) is
                             ' about 53.1 degrees, so the sweep is about 106 degrees.

@@ -45,7 +45,7 @@ Partial Public Class Form1
     End Function
     ' rotates the active image clockwise. Valid values is 90, 180 and 270
     Private Function RotateDisplay(ByVal angle As Integer) As Boolean
-        Dim retbmp As Bitmap, msg As String, prev_hresolution As Integer, prev_vresolution As Integer, new_hresolution As Integer, new_vresolution As Integer
+        Dim retbmp As Bitmap, msg As String, prev_hresolution As Integer, prev_vresolution As Integer
         If mCount > 0 Then
             ' Markups are burned into the page before turning. Answering No leaves the page
             ' unrotated and returns False.
@@ -72,9 +72,7 @@ Partial Public Class Form1
                     ' The values are passed crossed to SetResolution. Example: 200x300 dpi becomes
                     ' 300x200 after a quarter turn. The 180 degree branch keeps both, because the
                     ' axes do not change.
-                    new_hresolution = prev_hresolution 'vertical and horizontal change places
-                    new_vresolution = prev_vresolution
-                    img.SetResolution(new_vresolution, new_hresolution)
+                    img.SetResolution(prev_vresolution, prev_hresolution) 'vertical and horizontal change places
                     retbmp.Dispose()
                 Else
                     ' Clone is used for 1-bit images so their pixel format stays. The deeper
@@ -84,9 +82,7 @@ Partial Public Class Form1
                     retbmp.RotateFlip(RotateFlipType.Rotate90FlipNone)
 
                     img = retbmp.Clone
-                    new_hresolution = prev_hresolution 'vertical and horizontal change places
-                    new_vresolution = prev_vresolution
-                    img.SetResolution(new_vresolution, new_hresolution)
+                    img.SetResolution(prev_vresolution, prev_hresolution) 'vertical and horizontal change places
                     retbmp.Dispose()
 
                 End If
@@ -121,9 +117,7 @@ Partial Public Class Form1
                     retbmp.RotateFlip(RotateFlipType.Rotate270FlipNone)
 
                     img = New Bitmap(retbmp)
-                    new_hresolution = prev_hresolution 'vertical and horizontal change place
-                    new_vresolution = prev_vresolution
-                    img.SetResolution(new_vresolution, new_hresolution)
+                    img.SetResolution(prev_vresolution, prev_hresolution) 'vertical and horizontal change place
                     retbmp.Dispose()
                 Else
                     retbmp = img.Clone
@@ -131,9 +125,7 @@ Partial Public Class Form1
                     retbmp.RotateFlip(RotateFlipType.Rotate270FlipNone)
 
                     img = retbmp.Clone
-                    new_hresolution = prev_hresolution 'vertical and horizontal change place
-                    new_vresolution = prev_vresolution
-                    img.SetResolution(new_vresolution, new_hresolution)
+                    img.SetResolution(prev_vresolution, prev_hresolution) 'vertical and horizontal change place
                     retbmp.Dispose()
 
                 End If
@@ -252,7 +244,7 @@ Partial Public Class Form1
     End Sub
     Public Sub setnewresolution(ByVal resstring As String, ByVal resample As Boolean)
         Dim vresolution As Integer, resolution As Integer, newresolution As Integer, newvresolution As Integer
-        Dim targetres As Integer, targetvres As Integer, height As Integer
+        Dim height As Integer
         Dim width As Integer, pos As Integer, n1 As String
         Dim n2 As String
 
@@ -275,15 +267,13 @@ Partial Public Class Form1
                 MessageBox.Show("Incorrect value", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            targetres = newresolution
-            targetvres = newvresolution
             ' Both values must lie within 20..1000 inclusive.
-            If targetres < 20 Or targetvres < 20 Then
+            If newresolution < 20 Or newvresolution < 20 Then
                 MessageBox.Show("Incompatible value", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
 
             End If
-            If targetres > 1000 Or targetvres > 1000 Then
+            If newresolution > 1000 Or newvresolution > 1000 Then
                 MessageBox.Show("Incompatible value", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
 
@@ -292,21 +282,21 @@ Partial Public Class Form1
             resolution = img.HorizontalResolution
             vresolution = img.VerticalResolution
             ' An unchanged resolution returns at once, without the keep dialog.
-            If targetres = resolution And targetvres = vresolution Then
+            If newresolution = resolution And newvresolution = vresolution Then
                 Exit Sub
             End If
 
             ' Without resampling, only the dpi tag changes and the pixels stay the same.
             If resample = False Then
-                img.SetResolution(targetres, targetvres)
+                img.SetResolution(newresolution, newvresolution)
             Else
                 If resample = True Then
                     width = img.Width
                     height = img.Height
                     ' The physical size is kept. Example: 2480 px at 300 dpi resampled to 150 dpi
                     ' gives 1240 px. The result is always 24 bits per pixel.
-                    Dim i As Integer = width / resolution * targetres
-                    Dim j As Integer = height / vresolution * targetvres
+                    Dim i As Integer = width / resolution * newresolution
+                    Dim j As Integer = height / vresolution * newvresolution
                     newbmp = New Bitmap(i, j, Imaging.PixelFormat.Format24bppRgb)
                     gn = Graphics.FromImage(newbmp)
                     gn.Clear(Color.White)
@@ -320,7 +310,7 @@ Partial Public Class Form1
                     img = New Bitmap(newbmp)
                     ' gt must be rebuilt because it drew on the disposed img.
                     gt = Graphics.FromImage(img)
-                    img.SetResolution(targetres, targetvres)
+                    img.SetResolution(newresolution, newvresolution)
                     newbmp.Dispose()
 
 

@@ -115,7 +115,7 @@ Partial Public Class Form1
                     ' The frame is inset by half the pen width so the whole stroke stays inside
                     ' the canvas.
                     gPath.AddRectangle(New Rectangle(shift_text / 2, shift_text / 2, insertimage.Width - shift_text, insertimage.Height - shift_text))
-                    Dim colorborder As Color = Color.FromArgb(255, 0, 0, 0)
+                    Dim colorborder As Color = Color.Black
                     gg.DrawPath(New Pen(colorborder, shift_text), gPath)
                 Else
                     tt.Y = tt.Y + Me.Font.Size / 9 + ratiox + ratiox
@@ -123,7 +123,7 @@ Partial Public Class Form1
 
                     Dim border_path As New Drawing2D.GraphicsPath
                     border_path.AddRectangle(New Rectangle(shift_text / 2, shift_text / 2, insertimage.Width - shift_text, insertimage.Height - shift_text))
-                    Dim colorborder As Color = Color.FromArgb(255, 0, 0, 0)
+                    Dim colorborder As Color = Color.Black
                     gg.DrawPath(New Pen(colorborder, shift_text), border_path)
                 End If
             Else

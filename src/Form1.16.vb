@@ -191,11 +191,7 @@ Partial Public Class Form1
 
             ModuleGlobal.lastbarcodetext = filename
 
-            Dim retkod As Boolean = False
-
-            retkod = code39(filename)
-
-            If Not retkod Then
+            If Not code39(filename) Then
                 ModuleGlobal.frmBarcode.Close()
                 Exit Sub
             End If

@@ -783,12 +783,12 @@ Partial Public Class Form1
     End Sub
 
     Private Sub NextFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextFileToolStrip.Click
-        Dim retVal As Integer = CInt(frmMain.NextPrior(1))
+        frmMain.NextPrior(1)
 
     End Sub
 
     Private Sub PriorFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PriorFileToolStrip.Click
-        Dim retVal As Integer = CInt(frmMain.NextPrior(-1))
+        frmMain.NextPrior(-1)
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStrip.Click
