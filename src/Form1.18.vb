@@ -95,8 +95,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStripMarkup_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripMarkup.Opening
         ' Returning False cancels the menu, so the markup tools never show while initiatemarkup
         ' refuses.
-        Dim success As Boolean = initiatemarkup()
-        If success = False Then e.Cancel = True
+        If initiatemarkup() = False Then e.Cancel = True
     End Sub
 
     Public Function initiatemarkup() As Boolean
@@ -108,7 +107,6 @@ Partial Public Class Form1
         ' nothing, and markup stays allowed.
         Dim ps() As Process = Process.GetProcessesByName("ZalraRo")
         For i = 0 To ps.Length - 1
-            Dim p As Process = ps(i)
             instances = instances + 1
         Next
         If instances > 1 Then
@@ -157,8 +155,7 @@ Partial Public Class Form1
 
         If drawingpen Is Nothing Then
             drawingpen = New Pen(Color.FromArgb(255, 112, 0, 0), 2)
-            Dim dStyle As DashStyle = DashStyle.Dot
-            drawingpen.DashStyle = dStyle
+            drawingpen.DashStyle = DashStyle.Dot
         End If
 
         ' Inserting from the clipboard is offered only when it holds a bitmap.

@@ -66,10 +66,8 @@ Partial Public Class Form1
     End Function
 
     Private Sub ContextMenuStripModify_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripModify.Opening
-        Dim i As Boolean
-        i = initiatemodifications()
         ' Cancelling here stops the modify menu from opening at all.
-        If i = False Then e.Cancel = True
+        If initiatemodifications() = False Then e.Cancel = True
     End Sub
 
     Function initiatemodifications() As Boolean
@@ -99,10 +97,10 @@ Partial Public Class Form1
         ' Pages below 24 bits per pixel are converted first, so gt draws on a 24-bit bitmap.
         If n < 24 Then
             convertto24bit()
-            gt = Graphics.FromImage(CType(img, Image))
+            gt = Graphics.FromImage(img)
         End If
 
-        If gt Is Nothing Then gt = Graphics.FromImage(CType(img, Image))
+        If gt Is Nothing Then gt = Graphics.FromImage(img)
 
         ' The PictureBox graphics object is created once and reused.
         If gpb Is Nothing Then
@@ -315,11 +313,8 @@ Partial Public Class Form1
             f.ShowDialog()
             If f.Tag = "ok" Then
 
-                Dim s1, s2 As String
-                s1 = f.ComboBox1.Text
-                s2 = s1.Trim
                 ' The combo text is trimmed before it is parsed.
-                setnewresolution(s2, False)
+                setnewresolution(f.ComboBox1.Text.Trim, False)
             Else
                 ' Cancelling returns after the backup has been written, with the page unchanged.
                 Exit Sub
@@ -339,10 +334,7 @@ Partial Public Class Form1
             f.Text = "Resolution, with resampling"
             f.ShowDialog()
             If f.Tag = "ok" Then
-                Dim s1, s2 As String
-                s1 = f.ComboBox1.Text
-                s2 = s1.Trim
-                setnewresolution(s2, True)
+                setnewresolution(f.ComboBox1.Text.Trim, True)
             Else
                 Exit Sub
             End If
@@ -443,10 +435,6 @@ Partial Public Class Form1
         End If
 
         gt.Clear(Color.White)
-
-        Dim r1, r2 As Rectangle
-        r1 = New Rectangle(0, 0, img.Width, img.Height)
-        r2 = New Rectangle(0, 0, imgtemp.Width, imgtemp.Height)
 
         ' img takes a clone, so imgtemp can be disposed below without affecting the displayed
         ' page.
@@ -567,8 +555,7 @@ Partial Public Class Form1
             outputbits = 24
             ' The tile pattern shows through the transparent pixels in the preview. Both
             ' background settings are reset after the Keep dialog.
-            Dim b As Bitmap = CType(frmMain.PictureBoxTile.Image, Bitmap)
-            PictureBox2.BackgroundImage = b
+            PictureBox2.BackgroundImage = CType(frmMain.PictureBoxTile.Image, Bitmap)
             PictureBox2.BackgroundImageLayout = ImageLayout.Tile
 
             ' The resolution captured before the change is written back onto img.

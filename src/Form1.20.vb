@@ -199,7 +199,7 @@ Partial Public Class Form1
 
                     g.FillRectangle(Brushes.Red, New Rectangle(24, newheight, CInt(textsize.Width), CInt(textsize.Height)))
             End Select
-            g.DrawString(txt, helpfont, Brushes.White, New Point(2, CInt(newheight)))
+            g.DrawString(txt, helpfont, Brushes.White, New Point(2, newheight))
             g.Dispose()
             helpfont.Dispose()
             brush.Dispose()
@@ -258,10 +258,9 @@ Partial Public Class Form1
     Public Sub reporterror(ByVal code As String, ByVal msg As String)
         Beep()
         ToolStripStatusLabelError.Text = code
-        Dim tempdisplay As String = System.IO.Path.GetTempPath
         ' This path must match the one built in ContextMenuStripHelp_Opening, which enables the
         ' log menu item.
-        Dim filelog As String = tempdisplay & IO.Path.DirectorySeparatorChar & "errorlog.txt"
+        Dim filelog As String = System.IO.Path.GetTempPath & IO.Path.DirectorySeparatorChar & "errorlog.txt"
         Dim logtext As String = DateTime.Now & " " & code & "  " & msg & vbCrLf
         ' FileShare.None makes a second simultaneous writer fail. There is no Try here, so an open
         ' or write failure goes back to the caller.
@@ -370,8 +369,7 @@ Partial Public Class Form1
                     showwidth = newfilemaxsize
                     showheight = newfilemaxsize
                 End If
-                Dim thumb As Image = img.GetThumbnailImage(showwidth, showheight, Nothing, IntPtr.Zero)
-                frmundo.PictureBox1.Image = thumb
+                frmundo.PictureBox1.Image = img.GetThumbnailImage(showwidth, showheight, Nothing, IntPtr.Zero)
             Catch exc As Exception
             End Try
             '---
@@ -492,8 +490,7 @@ Partial Public Class Form1
 
     Private Sub ContextMenuStripHelp_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripHelp.Opening
         Dim filelog As String
-        Dim tempdisplay As String = System.IO.Path.GetTempPath
-        filelog = tempdisplay & IO.Path.DirectorySeparatorChar & "errorlog.txt"
+        filelog = System.IO.Path.GetTempPath & IO.Path.DirectorySeparatorChar & "errorlog.txt"
         If File.Exists(filelog) = True Then
             OpenErrorLog.Enabled = True
         Else

@@ -209,9 +209,6 @@ Partial Public Class Form1
                 ' When the last point lies within 10 display pixels of the first on both axes, it
                 ' is dropped. Lines run only through point nrpoints-2, and CloseFigure then joins
                 ' that point to the start.
-                Dim mips As New GraphicsPath
-                Dim apx = mPaths(currentitem).PathPoints
-
                 mPaths(currentitem) = New GraphicsPath
                 For i = 0 To nrpoints - 3
                     point1.X = mPaths_backup(currentitem).PathPoints(i).X
@@ -245,7 +242,7 @@ Partial Public Class Form1
         ' Does nothing when there are no pending markups.
         If mCount > 0 Then
             frmMain.savemarkup()
-            frmMain.helpmessage(" The pending markups have been inserted." & Chr(13) & Chr(10) & " Use Undo options to restore.", 0, 1)
+            frmMain.helpmessage(" The pending markups have been inserted." & vbCrLf & " Use Undo options to restore.", 0, 1)
         End If
     End Sub
 
@@ -328,10 +325,9 @@ Partial Public Class Form1
             For pageIndex = 0 To totalPages - 1
                 ' Each pass selects one frame before saving it under its own number.
                 sourceBitmap.SelectActiveFrame(oFDimension, pageIndex)
-                Dim startingnumber2 As Integer = fileusingzeros + pageIndex
                 ' Dropping the leading "1" restores the padded number. Page 0 gives 10001 → "0001"
                 ' and page 1 gives "0002".
-                endingzeros = (startingnumber2).ToString.Substring(1)
+                endingzeros = (fileusingzeros + pageIndex).ToString.Substring(1)
                 targetFileName2 = pathName & IO.Path.DirectorySeparatorChar & fileName & endingzeros & extensionName
                 Select Case extensionName
                     Case ".tif", ".tiff"

@@ -255,8 +255,7 @@ Partial Public Class Form1
     Private Sub OpenErrorLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenErrorLog.Click
 
         Try
-            Dim tempfldr As String = System.IO.Path.GetTempPath
-            Dim errorlogfile As String = tempfldr & IO.Path.DirectorySeparatorChar & "errorlog.txt"
+            Dim errorlogfile As String = System.IO.Path.GetTempPath & IO.Path.DirectorySeparatorChar & "errorlog.txt"
             ' Starting a document path opens it in the program associated with .txt. A missing log
             ' file or a missing association ends in the message below.
             Dim processPecification As New System.Diagnostics.Process()
@@ -363,7 +362,7 @@ Partial Public Class Form1
     ''' one file there starts with the language code. "DEU" needs a file matching "deu*.*".
     ''' </summary>
     Public Function testocr() As Boolean
-        Dim ocrfolder As String = Application.StartupPath.ToString + IO.Path.DirectorySeparatorChar & "OCR"
+        Dim ocrfolder As String = Application.StartupPath + IO.Path.DirectorySeparatorChar & "OCR"
         If Not System.IO.File.Exists(ocrfolder & IO.Path.DirectorySeparatorChar & "OCRApp.exe") Then
             MessageBox.Show(ocrfolder & IO.Path.DirectorySeparatorChar & "OCRApp.exe file is missing.  Please read OCR section in user guide.", "OCR", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False

@@ -134,8 +134,7 @@ Partial Public Class Form1
         img.MakeTransparent(Color.White)
         outputbits = 24
         ' The tile image is shown behind the page, so the areas turned transparent become visible.
-        Dim myimage As Bitmap = CType(frmMain.PictureBoxTile.Image, Bitmap)
-        PictureBox2.BackgroundImage = myimage
+        PictureBox2.BackgroundImage = CType(frmMain.PictureBoxTile.Image, Bitmap)
         PictureBox2.BackgroundImageLayout = ImageLayout.Tile
 
         img.SetResolution(imghor, imgvert)
@@ -387,10 +386,7 @@ Partial Public Class Form1
 
         frmMain.PictureBox2.Cursor = Cursors.Cross
 
-        Dim mymessage As String
-        mymessage = " Draw a rectangle to outline the crop area"
-
-        frmMain.helpmessage(mymessage, 0, 0)
+        frmMain.helpmessage(" Draw a rectangle to outline the crop area", 0, 0)
 
 
     End Sub

@@ -119,8 +119,7 @@ Partial Public Class Form1
     ''' strength at N, S, E and W. Strength 1 is the plain sharpen kernel (5 / -1).
     ''' </summary>
     Public Sub sharpenbitmap(ByVal bmp As Bitmap, ByVal strength As Single)
-        Dim s As Single = strength
-        convolvebitmap(bmp, New Single() {0, -s, 0, -s, 1 + 4 * s, -s, 0, -s, 0})
+        convolvebitmap(bmp, New Single() {0, -strength, 0, -strength, 1 + 4 * strength, -strength, 0, -strength, 0})
     End Sub
 
     ''' <summary>

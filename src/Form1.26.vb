@@ -171,7 +171,7 @@ Partial Public Class Form1
                         freehandpath.AddLine(newlinefrom, pagept)
                         ' The stroke is drawn straight onto the screen at its final width; Paint
                         ' draws the stored item after MouseUp.
-                        Dim pn As New Pen(Colorlines, CSng(mousethickness() * img.HorizontalResolution / 100 / ratiox))
+                        Dim pn As New Pen(Colorlines, mousethickness() * img.HorizontalResolution / 100 / ratiox)
                         pn.StartCap = LineCap.Round
                         pn.EndCap = LineCap.Round
                         gpb.DrawLine(pn, freehandpoint, pt)
