@@ -198,7 +198,7 @@ Public Class FormBubble
                 ' vertical dpi is scaled by the same ratio so the bubble isn't stretched. For
                 ' example, a 200x100 dpi image gives 300x150.
                 If Math.Abs(img.HorizontalResolution - img.VerticalResolution) > 10 Then
-                    mImage(mCount).SetResolution(CSng(mImage(mCount).HorizontalResolution), CSng(mImage(mCount).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution))
+                    mImage(mCount).SetResolution(mImage(mCount).HorizontalResolution, mImage(mCount).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution)
                 End If
 
                 currentitem = mCount
@@ -235,7 +235,7 @@ Public Class FormBubble
                 mColors(currentitem) = clr
 
                 If Math.Abs(img.HorizontalResolution - img.VerticalResolution) > 10 Then
-                    mImage(currentitem).SetResolution(CSng(mImage(currentitem).HorizontalResolution), CSng(mImage(currentitem).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution))
+                    mImage(currentitem).SetResolution(mImage(currentitem).HorizontalResolution, mImage(currentitem).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution)
                 End If
                 frmBubble.Close()
                 frmMain.PictureBox2.Refresh()

@@ -82,7 +82,7 @@ Public Class FormNumbering
             ' As for the bubble: on a page whose two dpi values differ by more than 10, the
             ' vertical dpi is scaled by the same ratio so the circle isn't stretched.
             If Math.Abs(img.HorizontalResolution - img.VerticalResolution) > 10 Then
-                mImage(mCount).SetResolution(CSng(mImage(mCount).HorizontalResolution), CSng(mImage(mCount).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution))
+                mImage(mCount).SetResolution(mImage(mCount).HorizontalResolution, mImage(mCount).HorizontalResolution * img.VerticalResolution / img.HorizontalResolution)
             End If
 
             currentitem = mCount

@@ -64,7 +64,7 @@ Public Class FormRedactLine
     End Sub
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxColor.Click
-        frmMain.ColorDialog1.FullOpen = 0
+        frmMain.ColorDialog1.FullOpen = False
         If frmMain.ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             If CheckBoxTransparent.Checked = True Then
                 ' Alpha 128 of 255 makes the preview about half opaque.

@@ -50,7 +50,7 @@ Public Class FormUndo
                 Using bmp As Image = Image.FromStream(ms)
                     ' Sized by the page's physical aspect, as the caller sizes the current page.
                     Dim boxsize As Integer = PictureBox1.Width
-                    Dim bfactor As Single = CSng((bmp.Height / bmp.VerticalResolution) / (bmp.Width / bmp.HorizontalResolution))
+                    Dim bfactor As Single = (bmp.Height / bmp.VerticalResolution) / (bmp.Width / bmp.HorizontalResolution)
                     ' A version that carries no resolution (libgdiplus writes none) has its pixels' aspect.
                     If Single.IsNaN(bfactor) Then bfactor = CSng(bmp.Height / bmp.Width)
                     Dim showwidth As Integer = boxsize

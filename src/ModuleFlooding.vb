@@ -107,7 +107,7 @@ Module ModuleFlooding
 
             ' GetHbitmap makes a GDI copy of img. The fill is drawn on that copy, not on img
             ' itself.
-            f = CType(SelectObject(temp_hdc, himg), IntPtr)
+            f = SelectObject(temp_hdc, himg)
 
             Dim crefill As Integer
             crefill = fillcolor.ToArgb()
@@ -116,7 +116,7 @@ Module ModuleFlooding
             ptr = CreateSolidBrush(ColorTranslator.ToWin32(fillcolor))
             Dim hFPBrush As IntPtr
 
-            hFPBrush = CType(SelectObject(temp_hdc, ptr), IntPtr)
+            hFPBrush = SelectObject(temp_hdc, ptr)
 
             Dim col As Color
 

@@ -733,7 +733,7 @@ Module ModuleSave
                 form1.ShowDialog()
                 ' appendfront follows the Append front button and matters only when append ends up
                 ' True.
-                appendfront = CBool(form1.RadioButtonAppendfront.Checked)
+                appendfront = form1.RadioButtonAppendfront.Checked
                 If form1.Tag = "Append" Then
                     append = True
                 ElseIf form1.Tag = "Overwrite" Then
