@@ -5,8 +5,7 @@ Public Class FormBubble
     Private Sub FormBubble_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If TextBox1.Text <> "" Then TextBox1.SelectionStart = TextBox1.Text.Length
 
-        Dim Message As String = "The frame and text can resized when completed."
-        Label1.Text = Message
+        Label1.Text = "The frame and text can resized when completed."
 
         Me.TextBox1.Focus()
 
@@ -28,7 +27,6 @@ Public Class FormBubble
         Dim txtarray As String() = txt.Split(ControlChars.Lf)
 
         Dim lns As String = txtarray.Length
-        Dim txtx As String = txt
 
         Dim xshift As Integer = 0
         Dim yshift As Integer = 0
@@ -71,10 +69,8 @@ Public Class FormBubble
         ' would vanish with it.
         g2.Clear(nwbackcolor)
 
-        Dim rectx As Integer = 20
-        Dim recty As Integer = 20
-        rect.X = rectx
-        rect.Y = recty
+        rect.X = 20
+        rect.Y = 20
 
         ' With a 400x200 body, bwidth is 8 (the corner bevel), bheight is 40 (the pointer height),
         ' bheight2 is 20 (half the pointer base) and bwidth2 is 200 (the horizontal centre).
@@ -142,7 +138,7 @@ Public Class FormBubble
         If top Then g2.TranslateTransform(0, bheight) 'text lower top
 
         brush.Color = textcolor2
-        g2.DrawString(txtx, font, brush, New Point(rect.X + rect.Width / 2, rect.Y + textheight), sf)
+        g2.DrawString(txt, font, brush, New Point(rect.X + rect.Width / 2, rect.Y + textheight), sf)
         Try
             ' Pure white or black bubbles are re-encoded with CCITT4 and reloaded from a temp
             ' file. Any failure here is ignored, and the in-memory bitmap is kept.

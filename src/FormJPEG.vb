@@ -20,8 +20,7 @@ Public Class FormJPEG
         ' An entry is selected only if defaultJPEGquality equals one of the listed values.
         ComboBoxJPEG.SelectedItem = defaultJPEGquality
 
-        Dim str$ = "You can specify the JPEG quality factor, For standard quality, use the default 80. Otherwise enter a value between 10 and 100. The lower the value, the smaller the file size. 50-60 is generally still acceptable."
-        TextBox1.Text = str
+        TextBox1.Text = "You can specify the JPEG quality factor, For standard quality, use the default 80. Otherwise enter a value between 10 and 100. The lower the value, the smaller the file size. 50-60 is generally still acceptable."
     End Sub
 
     Private Sub ButtonClose_Click(sender As Object, ByVal e As System.EventArgs) Handles ButtonClose.Click

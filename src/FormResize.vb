@@ -229,9 +229,7 @@ Public Class FormResize
                 frmcurb.Textbox1.Font = mFonts(currentitem)
                 frmcurb.Text = "Curved Text (EDIT)"
                 frmcurb.Tag = "edit"
-                Dim x As Integer = Me.Left + 10
-                Dim y As Integer = Me.Top + 150
-                frmcurb.Location = New Point(x, y)
+                frmcurb.Location = New Point(Me.Left + 10, Me.Top + 150)
                 frmcurb.TopMost = True
                 frmcurb.ShowDialog()
             ElseIf mOptions(currentitem) = "image" Then

@@ -166,9 +166,7 @@ Public Class FormTextInput
                     TextBox1.Focus()
                     Exit Sub
                 End If
-                Dim msgtxt As String
-                msgtxt = "The text will be inserted at the top of the image. You can then move it to the correct location. Next time, instead of clicking OK, you can specify the text insert location with a mouse click."
-                MessageBox.Show(msgtxt, "Suggestion", MessageBoxButtons.OK)
+                MessageBox.Show("The text will be inserted at the top of the image. You can then move it to the correct location. Next time, instead of clicking OK, you can specify the text insert location with a mouse click.", "Suggestion", MessageBoxButtons.OK)
                 ' The counter is increased first, so the new note is written into the slot at the
                 ' new mCount.
                 frmMain.mCount_increase()
@@ -176,8 +174,7 @@ Public Class FormTextInput
                 mText(mCount) = frmtextinput.TextBox1.Text
                 mColors(mCount) = frmtextinput.TextBox1.ForeColor
                 mOptions(mCount) = "text"
-                Dim fntf As Drawing.Font = fnt
-                Dim sizef As SizeF = gpb.MeasureString(mText(mCount), fntf)
+                Dim sizef As SizeF = gpb.MeasureString(mText(mCount), fnt)
                 mPaths(mCount) = New Drawing2D.GraphicsPath
                 Dim mWidth As Integer = CInt(img.HorizontalResolution / 100)
                 If frmtextinput.AlignmentListBox.SelectedIndex = 1 Then
