@@ -61,7 +61,6 @@ Partial Public Class Form1
 
             Dim bmp2 As Bitmap = Nothing
 
-            Dim k As Integer
 
             Dim csix As Integer
             Dim csiy As Integer

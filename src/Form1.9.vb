@@ -241,7 +241,6 @@ Partial Public Class Form1
         Dim Formsave As FormSaveMain
         Dim savewhat As String
         Dim msgstr As String
-        Dim nrst As String
 
 
         ' Markups are flattened into the image before saving and stay inserted even if the user

@@ -276,7 +276,6 @@ Public Class FormTextInput
         charform.Top = Me.Top
         Dim txtstr1 As String
         Dim txtstr2 As String
-        Dim finaltext As String
         charform.ShowDialog()
         Try
             ' If nothing was picked, SelectedItem is Nothing and the exception is swallowed,
