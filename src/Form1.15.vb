@@ -380,16 +380,16 @@ Partial Public Class Form1
             eps = New EncoderParameters(1)
             eps.Param(0) = New EncoderParameter(Encoder.Compression,
              CLng(System.Drawing.Imaging.EncoderValue.CompressionCCITT4))
-            ' codexinfo ends up as the last encoder with the TIFF MIME type.
+            ' codecinfo ends up as the last encoder with the TIFF MIME type.
             For Each ii In System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders
-                codex_info = ii
-                If codex_info.MimeType = "image/tiff" Then codexinfo = codex_info
+                codec_info = ii
+                If codec_info.MimeType = "image/tiff" Then codecinfo = codec_info
             Next
             Dim tstfile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & IO.Path.DirectorySeparatorChar & "compatibilitytest.tif"
             Dim btmp As Bitmap = New Bitmap(20, 20, PixelFormat.Format24bppRgb)
             eps.Param(0) = New EncoderParameter(Encoder.Compression, CLng(EncoderValue.CompressionCCITT4))
 
-            btmp.Save(tstfile, codexinfo, eps)
+            btmp.Save(tstfile, codecinfo, eps)
             syscompatible = True
         Catch ex As Exception
             syscompatible = False

@@ -198,14 +198,14 @@ Partial Public Class Form1
 
         setpanscroll(False)
         operationtype = "curved text"
-        frmcurb = New FormCurbedText
-        frmcurb.Textbox1.Focus()
-        frmcurb.Location = New Point(Me.Left + 10, Me.Top + 150)
-        frmcurb.Left = 100
-        frmcurb.Top = 150
-        frmcurb.TopMost = True
-        frmcurb.ShowDialog()
-        frmcurb.Textbox1.Focus()
+        frmcurvedtext = New FormCurvedText
+        frmcurvedtext.Textbox1.Focus()
+        frmcurvedtext.Location = New Point(Me.Left + 10, Me.Top + 150)
+        frmcurvedtext.Left = 100
+        frmcurvedtext.Top = 150
+        frmcurvedtext.TopMost = True
+        frmcurvedtext.ShowDialog()
+        frmcurvedtext.Textbox1.Focus()
 
     End Sub
 

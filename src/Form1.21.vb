@@ -17,9 +17,9 @@ Partial Public Class Form1
         ' and 2 is LZW. Each save below picks between them by bit depth.
         eps.Param(0) = New EncoderParameter(Encoder.Compression, 4)
         Dim info As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders()
-        ' Takes the TIFF encoder. If none is listed, codexinfo keeps its earlier value.
-        For Each codex_info In info
-            If codex_info.MimeType = "image/tiff" Then codexinfo = codex_info
+        ' Takes the TIFF encoder. If none is listed, codecinfo keeps its earlier value.
+        For Each codec_info In info
+            If codec_info.MimeType = "image/tiff" Then codecinfo = codec_info
         Next
         Dim j2 As Integer
         Try
@@ -42,7 +42,7 @@ Partial Public Class Form1
                     Else
                         eps.Param(0) = New EncoderParameter(Encoder.Compression, 2)
                     End If
-                    originalbackup.Save(destname, codexinfo, eps)
+                    originalbackup.Save(destname, codecinfo, eps)
                 End If
             Catch ex2 As Exception
                 frmMain.reporterror("E515", ex2.Message)
@@ -100,14 +100,14 @@ Partial Public Class Form1
                 Dim rectsource = New Rectangle(0, 0, img.Width, img.Height)
                 notUsed.DrawImage(img, rectsource, rectsource, GraphicsUnit.Pixel)
                 targetbitmap.SetResolution(hres, vres)
-                targetbitmap.Save(sourcename, codexinfo, eps)
+                targetbitmap.Save(sourcename, codecinfo, eps)
                 Application.DoEvents()
                 targetbitmap.Dispose()
                 targetbitmap = Nothing
                 notUsed.Dispose()
                 notUsed = Nothing
             Else
-                img.Save(sourcename, codexinfo, eps)
+                img.Save(sourcename, codecinfo, eps)
             End If
             ' Marks the document as having unsaved changes.
             filesaved = False

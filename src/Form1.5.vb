@@ -23,7 +23,7 @@ Partial Public Class Form1
             frmConfirmation = New FormConfirmation
             Paint_Pen2 = New Pen(Color.Black, 1)
             Paint_brush = New SolidBrush(Color.Black)
-            frmcurb = New FormCurbedText
+            frmcurvedtext = New FormCurvedText
             frmtextinput = New FormTextInput
             frmredactRect = New FormRedactRect
             frmHighlight = New FormHighlight

@@ -147,7 +147,7 @@ Public Class FormBubble
                     eps.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Compression, EncoderValue.CompressionCCITT4)
 
                     Dim strtemppath As String = System.IO.Path.GetTempFileName
-                    bm.Save(strtemppath, codexinfo, eps)
+                    bm.Save(strtemppath, codecinfo, eps)
                     Application.DoEvents()
                     bm.Dispose()
                     bm = Nothing

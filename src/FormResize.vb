@@ -223,15 +223,15 @@ Public Class FormResize
                 frmtextinput.TopMost = True
                 frmtextinput.ShowDialog()
             ElseIf mOptions(currentitem) = "curved text" Then
-                frmcurb = New FormCurbedText
-                frmcurb.Textbox1.ForeColor = mColors(currentitem)
-                frmcurb.Textbox1.Text = mText(currentitem)
-                frmcurb.Textbox1.Font = mFonts(currentitem)
-                frmcurb.Text = "Curved Text (EDIT)"
-                frmcurb.Tag = "edit"
-                frmcurb.Location = New Point(Me.Left + 10, Me.Top + 150)
-                frmcurb.TopMost = True
-                frmcurb.ShowDialog()
+                frmcurvedtext = New FormCurvedText
+                frmcurvedtext.Textbox1.ForeColor = mColors(currentitem)
+                frmcurvedtext.Textbox1.Text = mText(currentitem)
+                frmcurvedtext.Textbox1.Font = mFonts(currentitem)
+                frmcurvedtext.Text = "Curved Text (EDIT)"
+                frmcurvedtext.Tag = "edit"
+                frmcurvedtext.Location = New Point(Me.Left + 10, Me.Top + 150)
+                frmcurvedtext.TopMost = True
+                frmcurvedtext.ShowDialog()
             ElseIf mOptions(currentitem) = "image" Then
                 ' Only bubble kinds 5 and 6 get an editor here: 6 maps to the top tip and 5 to the
                 ' bottom. This form is hidden before the dialog and is not shown again by this

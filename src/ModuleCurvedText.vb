@@ -9,7 +9,7 @@ Module ModuleCurvedText
 
     ''' <summary>
     ''' Creates a new curved text item (currentitem 0 or less, text, font and colour taken from
-    ''' frmcurb) or rebuilds the current one from its stored text, font, colour and columns.
+    ''' frmcurvedtext) or rebuilds the current one from its stored text, font, colour and columns.
     ''' Column 10 is the diameter in cm or inches (cm*5 by default), column 11 the clockwise
     ''' rotation in degrees (copied to column 2), column 12 the flip flag (0 or -1). opacity is only
     ''' stored in column 4; paint applies it. The bitmap's top-left is placed at x, y in page
@@ -33,9 +33,9 @@ Module ModuleCurvedText
                     frmMain.reporterror("E152", "No free markup slot for curved text")
                     Exit Sub
                 End If
-                txt = frmcurb.Textbox1.Text
-                fnt = frmcurb.Textbox1.Font
-                clr = frmcurb.Textbox1.ForeColor
+                txt = frmcurvedtext.Textbox1.Text
+                fnt = frmcurvedtext.Textbox1.Font
+                clr = frmcurvedtext.Textbox1.ForeColor
                 diameter = cm * 5
                 angle = 0
                 flip = 0

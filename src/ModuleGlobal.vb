@@ -39,8 +39,8 @@ Module ModuleGlobal
     Public bitmapStream As System.IO.FileStream
 
     Public oFDimension As System.Drawing.Imaging.FrameDimension
-    Public codex_info As System.Drawing.Imaging.ImageCodecInfo
-    Public codexinfo As System.Drawing.Imaging.ImageCodecInfo
+    Public codec_info As System.Drawing.Imaging.ImageCodecInfo
+    Public codecinfo As System.Drawing.Imaging.ImageCodecInfo
     Public thumb_w As Integer
     Public thumb_h As Integer
     Public cmd As String
@@ -57,7 +57,7 @@ Module ModuleGlobal
     Public frmtextinput As FormTextInput
     Public frmBarcode As FormBarcode
     Public frmresize As FormResize
-    Public frmcurb As FormCurbedText
+    Public frmcurvedtext As FormCurvedText
     Public frmsetup As FormSetup
     Public frmapps As FormApps
     Public frmCrop As FormCrop
@@ -66,7 +66,7 @@ Module ModuleGlobal
     Public frmundo As FormUndo
     Public frmrotation As FormRotation
     Public frmHelp As FormHelp
-    Public frmScreen As FormScreenvb
+    Public frmScreen As FormScreen
 
     Public frmredact As FormRedactLine
     Public frmredactRect As FormRedactRect

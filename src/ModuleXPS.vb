@@ -21,12 +21,12 @@ Module ModuleXPS
         encParamsCloseFrame.Param(0) = New EncoderParameter(encSave, CLng(EncoderValue.Flush))
 
         'create encoder
-        Dim codex_infos() As ImageCodecInfo = ImageCodecInfo.GetImageEncoders
+        Dim codec_infos() As ImageCodecInfo = ImageCodecInfo.GetImageEncoders
         Dim x As Integer
         ' Keeps the last encoder whose MIME type is image/tiff.
-        For x = 0 To codex_infos.Length - 1
-            codex_info = codex_infos(x)
-            If codex_info.MimeType = "image/tiff" Then codexinfo = codex_info
+        For x = 0 To codec_infos.Length - 1
+            codec_info = codec_infos(x)
+            If codec_info.MimeType = "image/tiff" Then codecinfo = codec_info
         Next
 
         Try
@@ -96,7 +96,7 @@ Module ModuleXPS
                         Else
                             myEncoderParameters4.Param(0) = New EncoderParameter(Encoder.Compression, CLng(EncoderValue.CompressionCCITT4))
                         End If
-                        myframe.Save(tifffilename, codexinfo, myEncoderParameters4)
+                        myframe.Save(tifffilename, codecinfo, myEncoderParameters4)
                     Catch myerr As Exception
                         frmMain.PictureBox2.Cursor = Cursors.Default
                         Return 4
@@ -120,7 +120,7 @@ Module ModuleXPS
                         End If
                         ' The MultiFrame save opens the file, and later pages are appended through
                         ' this same bitmap.
-                        myframe2.Save(tifffilename, codexinfo, encParamsMulti) 'start long TIFF string
+                        myframe2.Save(tifffilename, codecinfo, encParamsMulti) 'start long TIFF string
 
                     Catch myerr As Exception
                         frmMain.PictureBox2.Cursor = Cursors.Default

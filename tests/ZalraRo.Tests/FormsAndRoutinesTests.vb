@@ -384,9 +384,9 @@ Public Class FormsAndRoutinesTests
     End Sub
     Shared Sub Curved_text_steps()
         OpenPage("curved.png")
-        Dialogs.Answer("FormCurbedText", Sub(f)
-                                             CType(f, FormCurbedText).Textbox1.Text = "CURVED TEXT ON A CIRCLE"
-                                             CType(f, FormCurbedText).ButtonTextOK.PerformClick()
+        Dialogs.Answer("FormCurvedText", Sub(f)
+                                             CType(f, FormCurvedText).Textbox1.Text = "CURVED TEXT ON A CIRCLE"
+                                             CType(f, FormCurvedText).ButtonTextOK.PerformClick()
                                          End Sub)
         Markup(frmMain.CurvedTextToolStripMenuItem)
         Assert.Equal(1, mCount)

@@ -225,7 +225,7 @@ Public Class MarkupMenuTests
     Shared Sub Curved_text_is_inserted_steps()
         NewPage("markup-curved.png")
         currentitem = 0
-        Dialogs.Answer("FormCurbedText", TypeAndOK("Round and round", "ButtonTextOK"))
+        Dialogs.Answer("FormCurvedText", TypeAndOK("Round and round", "ButtonTextOK"))
         Markup(frmMain.CurvedTextToolStripMenuItem)
         Assert.Equal(1, mCount)
         Assert.Equal("curved text", mOptions(1))

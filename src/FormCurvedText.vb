@@ -1,5 +1,5 @@
 Imports System.Drawing.Drawing2D
-Public Class FormCurbedText
+Public Class FormCurvedText
     ' you will use the current text and font entered in the textbox to create text that curves
     ' the text is created from the text in the textbox in the form variable - this value is drawn
     ' on the form dialogue, and also separately to the global text paths used for display on the picturebox
@@ -79,7 +79,7 @@ Public Class FormCurbedText
         Textbox1.Focus()
     End Sub
 
-    Private Sub FormCurbedText_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormCurvedText_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated runs each time the dialog regains focus, so the operation type is set again
         ' after any other window cleared it.
         operationtype = "curved text"
@@ -89,21 +89,21 @@ Public Class FormCurbedText
         frmMain.PictureBox2.Cursor = Cursors.Default
     End Sub
 
-    Private Sub FormCurbedText_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormCurvedText_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         frmMain.PictureBox2.Cursor = Cursors.Default
         ' FormClosed also runs after Cancel and the title-bar close, so this hint can appear when
         ' nothing was inserted.
-        If frmcurb.Tag = "" Then frmMain.helpmessage("Text is inserted in left top corner. Click it, drag it.", 0, 0)
+        If frmcurvedtext.Tag = "" Then frmMain.helpmessage("Text is inserted in left top corner. Click it, drag it.", 0, 0)
     End Sub
 
-    Private Sub FormCurbedText_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormCurvedText_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' tidy up things that are left
         operationtype = ""
         frmMain.PictureBox2.Cursor = Cursors.Default
         frmMain.PictureBoxHelp.Refresh()
     End Sub
 
-    Private Sub FormCurbedText_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormCurvedText_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.BackColor = wincolor
     End Sub
 
@@ -121,7 +121,7 @@ Public Class FormCurbedText
     Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
         operationtype = ""
         frmMain.PictureBox2.Cursor = Cursors.Default
-        frmcurb.Close()
+        frmcurvedtext.Close()
     End Sub
 
     Private Sub ButtonSpecChars_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSpecChars.Click

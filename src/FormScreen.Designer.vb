@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FormScreenvb
+Partial Class FormScreen
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -70,7 +70,7 @@ Partial Class FormScreenvb
     Me.ButtonRestore.Text = "Restore last screenshot"
     Me.ButtonRestore.UseVisualStyleBackColor = True
     '
-    'FormScreenvb
+    'FormScreen
     '
     Me.AcceptButton = Me.ButtonOK
     Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -83,7 +83,7 @@ Partial Class FormScreenvb
     Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
     Me.MaximizeBox = False
     Me.MinimizeBox = False
-    Me.Name = "FormScreenvb"
+    Me.Name = "FormScreen"
     Me.ShowInTaskbar = False
     Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
     Me.Text = "Screenshot"

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FormCurbedText
+Partial Class FormCurvedText
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -126,7 +126,7 @@ Partial Class FormCurbedText
         Me.ButtonSpecChars.Text = "Special chars"
         Me.ButtonSpecChars.UseVisualStyleBackColor = True
         '
-        'FormCurbedText
+        'FormCurvedText
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -142,7 +142,7 @@ Partial Class FormCurbedText
         Me.Controls.Add(Me.Textbox1)
         Me.Font = New System.Drawing.Font("Corbel", 8.25!)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
-        Me.Name = "FormCurbedText"
+        Me.Name = "FormCurvedText"
         Me.ShowInTaskbar = False
         Me.Text = "Curved Text"
         Me.TopMost = True

@@ -1,4 +1,4 @@
-Public Class FormScreenvb
+Public Class FormScreen
 
   Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
     Dim msg As String = ""
@@ -11,7 +11,7 @@ Public Class FormScreenvb
     MessageBox.Show(msg, "Screen capture", MessageBoxButtons.OK, MessageBoxIcon.Information)
   End Sub
 
-  Private Sub FormScreenvb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+  Private Sub FormScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
     Try
       ' Restore is offered only while a screenshot is held; any error also leaves it disabled.
       If screenshot IsNot Nothing Then
