@@ -19,8 +19,8 @@ Partial Public Class Form1
 			Dim rad As Single = 0.0F
 			' The resolution is read before img is replaced and put back at the end, because the
 			' new bitmap does not take it from the source.
-			Dim midW1 As Integer = CInt(img.HorizontalResolution)
-			Dim midH1 As Integer = CInt(img.VerticalResolution)
+			Dim dpix As Integer = CInt(img.HorizontalResolution)
+			Dim dpiy As Integer = CInt(img.VerticalResolution)
 			rad = angle / 180.0F * Math.PI
 			'calculate drawing points:
 			Dim newimg As Bitmap = Nothing
@@ -69,7 +69,7 @@ Partial Public Class Form1
 			gt.Clear(Color.White)
 			' newimg is disposed below, so img must not hold newimg itself.
 			img = CType(newimg.Clone(), Bitmap)
-			img.SetResolution(midW1, midH1)
+			img.SetResolution(dpix, dpiy)
 
 			frmMain.displaynew("")
 			Application.DoEvents()
@@ -245,11 +245,11 @@ Partial Public Class Form1
 	Public Sub email(ByVal filename As String)
 		Try
 
-			Dim confirgquotestring As String
+			Dim mailarguments As String
 			If filename.IndexOf(" ") <> -1 Then
-				confirgquotestring = "/a " & Chr(34) & filename & Chr(34)
+				mailarguments = "/a " & Chr(34) & filename & Chr(34)
 			Else
-				confirgquotestring = "/a " & filename
+				mailarguments = "/a " & filename
 			End If
 			Dim pp As New System.Diagnostics.Process
 
@@ -268,7 +268,7 @@ Partial Public Class Form1
 			End If
 			rk.Close()
 			pp.StartInfo.FileName = emailapp
-			pp.StartInfo.Arguments = confirgquotestring
+			pp.StartInfo.Arguments = mailarguments
 			pp.Start()
 		Catch ex As System.Exception
 			MessageBox.Show(ex.Message, "Email Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -287,13 +287,13 @@ Partial Public Class Form1
 		openpage(np - 1, False)
 	End Sub
 	Public Sub imageinformation()
-		Dim tiffcompression As String = ""
-		Dim compr As String = ""
+		Dim formatline As String = ""
+		Dim heightline As String = ""
 		Dim pixelformatstring As String = ""
-		Dim extra As String = ""
-		Dim scale As String = ""
-		Dim imgalpha As String = ""
-		Dim pagenr As Integer = 0
+		Dim pixelformatline As String = ""
+		Dim widthline As String = ""
+		Dim formatname As String = ""
+		Dim propindex As Integer = 0
 		Try
 			Dim ima As Image = New Bitmap(currentfile)
 
@@ -304,66 +304,65 @@ Partial Public Class Form1
 				' reported belongs to the current page.
 				ima.SelectActiveFrame(dimension, currentpage)
 
-				imgalpha = "TIFF"
+				formatname = "TIFF"
 				Dim propItems As Imaging.PropertyItem() = ima.PropertyItems
-				For pagenr = 0 To propItems.Length - 1
-					' 259 is the TIFF Compression tag. The loop index walks property items, not
-					' pages.
-					If propItems(pagenr).Id = 259 Then
+				For propindex = 0 To propItems.Length - 1
+					' 259 is the TIFF Compression tag.
+					If propItems(propindex).Id = 259 Then
 						'gets value as a string starting with 1 = Uncompr., 2=CCITT, 3=T4 etc...
-						Dim tsr As String = BitConverter.ToString(propItems(pagenr).Value)
+						Dim tsr As String = BitConverter.ToString(propItems(propindex).Value)
 						If tsr <> "" Then
 							If Mid(tsr, 1, 2) = "04" Then
-								imgalpha = "TIFF Group 4"
+								formatname = "TIFF Group 4"
 							ElseIf Mid(tsr, 1, 2) = "03" Then
-								imgalpha = "TIFF Group 3"
+								formatname = "TIFF Group 3"
 							ElseIf Mid(tsr, 1, 2) = "01" Then
-								imgalpha = "TIFF Uncompressed"
+								formatname = "TIFF Uncompressed"
 							ElseIf tsr = "05-00" Then
-								imgalpha = "TIFF LZW"
+								formatname = "TIFF LZW"
 							ElseIf tsr = "05-80" Then
-								imgalpha = "TIFF Packbits"
+								formatname = "TIFF Packbits"
 							End If
 						End If
 					End If
 				Next
 			Else
 				If ima.RawFormat.Equals(Imaging.ImageFormat.Jpeg) Then
-					imgalpha = "JPEG"
+					formatname = "JPEG"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Gif) Then
-					imgalpha = "GIF"
+					formatname = "GIF"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Png) Then
-					imgalpha = "PNG"
+					formatname = "PNG"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Bmp) Then
-					imgalpha = "Bitmap"
+					formatname = "Bitmap"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Wmf) Then
-					imgalpha = "Metafile"
+					formatname = "Metafile"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Exif) Then
-					imgalpha = "EXIF"
+					formatname = "EXIF"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Emf) Then
-					imgalpha = "EMF"
+					formatname = "EMF"
 				ElseIf ima.RawFormat.Equals(Imaging.ImageFormat.Icon) Then
-					imgalpha = "ICON"
+					formatname = "ICON"
 				End If
 			End If
 			' The size in inches is pixels divided by PPI. For example, 1700 pixels at 200 PPI
 			' gives 8.50 inches.
 			Dim by As Single = ima.Width / ima.HorizontalResolution
 			Dim st As String = by.ToString("0.00")
-			scale = "Width: " & ima.Width & " pixels, " & CInt(ima.HorizontalResolution).ToString()
-			scale = scale & " PPI, " & st & " inches"
+			widthline = "Width: " & ima.Width & " pixels, " & CInt(ima.HorizontalResolution).ToString()
+			widthline = widthline & " PPI, " & st & " inches"
 			by = ima.Height / ima.VerticalResolution
 			st = by.ToString("0.00")
-			compr = "Height: " & ima.Height & " pixels, " & CInt(ima.VerticalResolution).ToString()
-			compr = compr & " PPI, " & st & " inches"
-			extra = "Pixel format: " & Image.GetPixelFormatSize(ima.PixelFormat)
-			tiffcompression = "Graphics format: " & imgalpha
+			heightline = "Height: " & ima.Height & " pixels, " & CInt(ima.VerticalResolution).ToString()
+			heightline = heightline & " PPI, " & st & " inches"
+			pixelformatline = "Pixel format: " & Image.GetPixelFormatSize(ima.PixelFormat)
+			formatline = "Graphics format: " & formatname
 
 			Dim fi As FileInfo
 			fi = My.Computer.FileSystem.GetFileInfo(currentfile)
-			Dim msg As String = tiffcompression & vbCrLf & scale
-			msg = msg & vbCrLf & compr & vbCrLf
-			msg = msg & extra & vbCrLf
+			Dim msg As String = formatline & vbCrLf & widthline
+			msg = msg & vbCrLf & heightline & vbCrLf
+			msg = msg & pixelformatline & vbCrLf
 			msg = msg & "Number of pages: " & nrpages & vbCrLf
 			msg = msg & pixelformatstring & vbCrLf
 			msg = msg & "File created: " & fi.CreationTime & vbCrLf
@@ -549,9 +548,9 @@ Partial Public Class Form1
 			' missing log throws and is ignored.
 			Dim myStream As New FileStream(errfile, FileMode.Open, FileAccess.Read)
 			Dim byteArray As Byte() = New Byte(CInt(myStream.Length - 1)) {}
-			Dim NumOfBytesRead As Integer = byteArray.Length
+			Dim loglength As Integer = byteArray.Length
 			myStream.Close()
-			If NumOfBytesRead > 1000 Then File.Delete(errfile)
+			If loglength > 1000 Then File.Delete(errfile)
 		Catch
 		End Try
 		If demoversion Then
@@ -566,28 +565,28 @@ Partial Public Class Form1
 		clearscreen()
 
 		' Cultures other than the six listed fall back to English.
-		Dim ThreeLetterISOLanguageName As String = System.Threading.Thread.CurrentThread.CurrentCulture.ThreeLetterISOLanguageName.ToUpperInvariant()
+		Dim languagecode As String = System.Threading.Thread.CurrentThread.CurrentCulture.ThreeLetterISOLanguageName.ToUpperInvariant()
 		'OCRLanguage default language for OCR software:
 
-		Select Case ThreeLetterISOLanguageName
+		Select Case languagecode
 			Case "ENG"
 				OCRDefaultLanguage.Text = "English"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case "DEU"
 				OCRDefaultLanguage.Text = "Deutsch"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case "ITA"
 				OCRDefaultLanguage.Text = "Italiano"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case "POR"
 				OCRDefaultLanguage.Text = "Português"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case "FRA"
 				OCRDefaultLanguage.Text = "Français"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case "NLD"
 				OCRDefaultLanguage.Text = "Nederlandse"
-				OCRLanguage = ThreeLetterISOLanguageName
+				OCRLanguage = languagecode
 			Case Else
 				OCRDefaultLanguage.Text = "English"
 				OCRLanguage = "ENG"

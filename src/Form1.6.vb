@@ -148,7 +148,7 @@ Partial Public Class Form1
                 cc = cc & vbCrLf & "Please review the document and click Yes to open the next page." & vbCrLf
                 cc = cc & vbCrLf & "To change the markups, click No and use the Undo options. There is also a 'Recall last markups' function in Markup options."
                 cc = cc & vbCrLf & vbCrLf & vbCrLf & "If you prefer to by-pass this message, RIGHT-click Next Page in the left side-bar, or click while pressing CTRL key."
-                If MessageBox.Show(cc, "Markups", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then GoTo nomment2
+                If MessageBox.Show(cc, "Markups", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then GoTo exitopenpage
             End If
         Else
             If mCount > 0 Then savemarkup()
@@ -162,7 +162,7 @@ Partial Public Class Form1
             If p < 0 Or p >= nrpages Then
                 frmMain.helpmessage(" End reached", 0, 0)
                 Beep()
-                GoTo nomment2
+                GoTo exitopenpage
             End If
             ' The previous image and graphics objects are released before they are replaced, so
             ' their GDI+ handles do not pile up across pages.
@@ -230,7 +230,7 @@ Partial Public Class Form1
             ToolStripStatusLabelPage.Text = "Page " & CStr(p + 1) & " of  " & nrpages & " page(s)"
         Catch ex As Exception
             frmMain.reporterror("E149", ex.Message)
-            GoTo nomment2
+            GoTo exitopenpage
         End Try
         Try
             If PanelThumbnails.Enabled And PanelThumbnails.Visible Then
@@ -285,7 +285,7 @@ Partial Public Class Form1
         Catch ex As Exception
             frmMain.reporterror("E150", ex.Message)
         End Try
-nomment2:
+exitopenpage:
     End Function
 
 End Class

@@ -143,11 +143,11 @@ Partial Public Class Form1
                 GoTo jumpout
             End Try
 
-            Dim sngw, sngh As Int32
+            Dim dpix, dpiy As Int32
             ' Resolution defaults to 100 dpi. A sourcebits value of 0 means the depth is still
             ' unknown.
-            sngw = 100
-            sngh = 100
+            dpix = 100
+            dpiy = 100
             sourcebits = 0
 
             Try
@@ -168,21 +168,21 @@ Partial Public Class Form1
                 Else
                     imgx.SelectActiveFrame(oFDimension, 0)
                     sourcebits = Image.GetPixelFormatSize(imgx.PixelFormat)
-                    If imgx.HorizontalResolution > 0 Then sngw = imgx.HorizontalResolution : sngh = imgx.VerticalResolution
+                    If imgx.HorizontalResolution > 0 Then dpix = imgx.HorizontalResolution : dpiy = imgx.VerticalResolution
                     ' The copy does not keep the source resolution, so it is set again from the
                     ' values read above.
                     img = New Bitmap(imgx)
                     gt = Graphics.FromImage(img)
-                    img.SetResolution(sngw, sngh)
+                    img.SetResolution(dpix, dpiy)
                 End If
             Catch ex As Exception
                 ' Repeats the GDI+ path so that a WPF failure at decode time still opens page 1.
                 imgx.SelectActiveFrame(oFDimension, 0)
                 sourcebits = Image.GetPixelFormatSize(imgx.PixelFormat)
-                If imgx.HorizontalResolution > 0 Then sngw = imgx.HorizontalResolution : sngh = imgx.VerticalResolution
+                If imgx.HorizontalResolution > 0 Then dpix = imgx.HorizontalResolution : dpiy = imgx.VerticalResolution
                 img = New Bitmap(imgx)
                 gt = Graphics.FromImage(img)
-                img.SetResolution(sngw, sngh)
+                img.SetResolution(dpix, dpiy)
             End Try
 
             ' A multi-frame GIF is treated as an animation. Forcing nrpages to 1 hides paging and
@@ -320,7 +320,7 @@ jumpout:
     ''' </summary>
     Public Function getframe(ByVal p As Int32) As Boolean
 
-        Dim dosomething As Boolean
+        Dim decoded As Boolean
         Try
             Dim frame = TiffDecoder.Frames(p)
             Dim encoder As BitmapEncoder
@@ -330,12 +330,12 @@ jumpout:
             encoder.Save(memstream)
             img = New Bitmap(memstream)
 
-            dosomething = True
+            decoded = True
         Catch ex As Exception
-            dosomething = False
+            decoded = False
 
         End Try
-        Return dosomething
+        Return decoded
     End Function
 
     ''' <summary>

@@ -26,8 +26,8 @@ Partial Public Class Form1
             ' Start pages above 400 clear the thumbnail cache first. A start past the end of the
             ' cache array leaves without drawing anything.
             If startpage > 400 Then
-                Dim ader As Integer = Me.thumbs.GetUpperBound(0)
-                If startpage > ader - 1 Then
+                Dim thumbsupper As Integer = Me.thumbs.GetUpperBound(0)
+                If startpage > thumbsupper - 1 Then
                     If Me.readonlyversion = True Then
                         Me.ButtonmenuMarkup.Enabled = True
                         Me.ButtonMenuProcess.Enabled = True
@@ -36,7 +36,7 @@ Partial Public Class Form1
                     Exit Sub
                 End If
 
-                Array.Clear(Me.thumbs, 0, ader)
+                Array.Clear(Me.thumbs, 0, thumbsupper)
 
             End If
 
@@ -64,7 +64,7 @@ Partial Public Class Form1
 
             Dim csix As Integer
             Dim csiy As Integer
-            Dim cm As Single
+            Dim aspect As Single
             Dim ch As Integer
             Dim cw As Integer
 
@@ -131,17 +131,17 @@ Partial Public Class Form1
 
                     ' Height over width in physical size, not in pixels. For example, 2480 x 3508
                     ' pixels at 300 dpi gives 1169.3 / 826.7 = 1.414.
-                    cm = bmp2.Height / csiy / (bmp2.Width() / csix)
+                    aspect = bmp2.Height / csiy / (bmp2.Width() / csix)
 
 
-                    ' The longer side is always 120. With cm = 1.414 the thumbnail is about 85 x
+                    ' The longer side is always 120. With aspect = 1.414 the thumbnail is about 85 x
                     ' 120.
-                    If cm > 1 Then
+                    If aspect > 1 Then
                         ch = 120
-                        cw = 120 / cm
-                    ElseIf cm < 1 Then
+                        cw = 120 / aspect
+                    ElseIf aspect < 1 Then
                         cw = 120
-                        ch = 120 * cm
+                        ch = 120 * aspect
 
 
                     Else
@@ -274,17 +274,17 @@ Partial Public Class Form1
             result = Me.showmarker()
 
 
-            Dim k1 As Integer
+            Dim lastshown As Integer
 
             ' Last page shown in the label, capped at the page count. With Value 10 and 12 pages
             ' the label reads "Pages 11 - 12".
             If VScrollBar3.Value + 5 > nrpages Then
 
-                k1 = nrpages
+                lastshown = nrpages
 
             Else
 
-                k1 = VScrollBar3.Value + 5
+                lastshown = VScrollBar3.Value + 5
 
             End If
 
@@ -297,7 +297,7 @@ Partial Public Class Form1
                 slot.BringToFront()
             Next
 
-            Label3.Text = "Pages " & VScrollBar3.Value + 1 & " - " & k1
+            Label3.Text = "Pages " & VScrollBar3.Value + 1 & " - " & lastshown
 
             If Me.readonlyversion Then
                 Me.ButtonmenuMarkup.Enabled = True
@@ -564,8 +564,8 @@ Partial Public Class Form1
 
                 End If
 
-                Dim filePath2 As String
-                filePath2 = Path.GetDirectoryName(filePath1)
+                Dim folder As String
+                folder = Path.GetDirectoryName(filePath1)
 
 
                 lastfilterstring = lastfilterstring.Trim().ToLower()
@@ -573,18 +573,18 @@ Partial Public Class Form1
 
                 ' Retrieving the list of files in the directory
                 Dim files() As String
-                files = Directory.GetFiles(filePath2, lastfilterstring)
+                files = Directory.GetFiles(folder, lastfilterstring)
 
-                Dim k1 As String
+                Dim listedfile As String
 
-                For Each k1 In files
+                For Each listedfile In files
 
 
                     If n = arrayfiles.GetUpperBound(0) > 99990 Then
                         Exit For
                     End If
 
-                    arrayfiles(n) = k1
+                    arrayfiles(n) = listedfile
 
                     n += 1
 
@@ -746,10 +746,10 @@ Partial Public Class Form1
             Dim horizontalresolution As Single = 0
             Dim verticalresolution As Single = 0
 
-            Dim hres As Single = 0
-            Dim vres As Single = 0
+            Dim printwidth As Single = 0
+            Dim printheight As Single = 0
 
-            Dim yres As Single = 0
+            Dim printscale As Single = 0
 
 
             Dim fieldwidth As Integer
@@ -758,7 +758,7 @@ Partial Public Class Form1
             Dim toPage As Integer
 
             'Select local page
-            Dim lPageCount As Integer = pgs_print - 1
+            Dim lastpageindex As Integer = pgs_print - 1
 
             fieldwidth = e.PageBounds.Width - 50
             fieldheight = e.PageBounds.Height - 37
@@ -778,7 +778,7 @@ Partial Public Class Form1
             ' last page. From 2 To 4 gives fromPage 1 and toPage 3, so three pages.
             If PrintDialog1.PrinterSettings.PrintRange = Printing.PrintRange.AllPages Then
                 fromPage = 0
-                toPage = lPageCount
+                toPage = lastpageindex
 
             Else
 
@@ -791,7 +791,7 @@ Partial Public Class Form1
                 End If
 
                 If toPage = 0 Then
-                    toPage = lPageCount
+                    toPage = lastpageindex
                 Else
                     toPage = toPage - 1
                 End If
@@ -860,15 +860,15 @@ Partial Public Class Form1
 
             ' Printer units are hundredths of an inch, so pixels divided by dpi/100 give the
             ' printed size. 2480 pixels at 300 dpi gives 826.7.
-            hres = pg_image.Width / horizontalresolution
-            vres = pg_image.Height / verticalresolution
+            printwidth = pg_image.Width / horizontalresolution
+            printheight = pg_image.Height / verticalresolution
 
             Dim pmheight As Integer
             Dim pmwidth As Integer
 
 
-            pmheight = vres
-            pmwidth = hres
+            pmheight = printheight
+            pmwidth = printwidth
 
 
             ' Pages that fit the field are printed at their physical size and never enlarged.
@@ -882,19 +882,19 @@ Partial Public Class Form1
                 scaley = fieldheight / pmheight
 
                 If scalex > scaley Then
-                    yres = scaley
+                    printscale = scaley
                 Else
-                    yres = scalex
+                    printscale = scalex
                 End If
 
             Else
-                yres = 1
+                printscale = 1
 
             End If
 
             ' A 300 dpi A4 scan is 827 x 1169 on a field of 800 x 1063. The scales are 0.967 and
             ' 0.909, so 0.909 is used and the page prints as 752 x 1063.
-            Dim rec As New Rectangle(0, 0, pmwidth * yres, pmheight * yres)
+            Dim rec As New Rectangle(0, 0, pmwidth * printscale, pmheight * printscale)
             description = "x4"
 
 
@@ -991,10 +991,10 @@ Partial Public Class Form1
             Dim horizontalresolution As Single = 0
             Dim verticalresolution As Single = 0
 
-            Dim hres As Single = 0
-            Dim vres As Single = 0
+            Dim printwidth As Single = 0
+            Dim printheight As Single = 0
 
-            Dim yres As Single = 0
+            Dim printscale As Single = 0
 
 
             Dim fieldwidth As Integer
@@ -1017,15 +1017,15 @@ Partial Public Class Form1
             If horizontalresolution = 0 Then horizontalresolution = 1
             If verticalresolution = 0 Then verticalresolution = 1
 
-            hres = pg_image.Width / horizontalresolution
-            vres = pg_image.Height / verticalresolution
+            printwidth = pg_image.Width / horizontalresolution
+            printheight = pg_image.Height / verticalresolution
 
             Dim pmheight As Integer
             Dim pmwidth As Integer
 
 
-            pmheight = vres
-            pmwidth = hres
+            pmheight = printheight
+            pmwidth = printwidth
             description = "c"
             If pmwidth > fieldwidth Or pmheight > fieldheight Then
 
@@ -1036,18 +1036,18 @@ Partial Public Class Form1
                 scaley = fieldheight / pmheight
 
                 If scalex > scaley Then
-                    yres = scaley
+                    printscale = scaley
                 Else
-                    yres = scalex
+                    printscale = scalex
                 End If
 
             Else
-                yres = 1
+                printscale = 1
 
             End If
             description = "d"
 
-            Dim rec As New Rectangle(0, 0, pmwidth * yres, pmheight * yres)
+            Dim rec As New Rectangle(0, 0, pmwidth * printscale, pmheight * printscale)
             e.Graphics.DrawImage(pg_image, rec)
 
             description = "e"

@@ -16,13 +16,13 @@ Module ModuleFlooding
 
         ' Sets the alpha byte of every pixel in img to op and leaves colour unchanged. Returns 0
         ' on success and 2 if any step throws.
-        Dim xc As Integer, yc As Integer, ht As Integer, wd As Integer, ptr As IntPtr, offset As Integer
+        Dim xc As Integer, yc As Integer, dpiy As Integer, dpix As Integer, ptr As IntPtr, offset As Integer
 
         Dim bub As Byte, gub As Byte, rub As Byte, abub As Byte
 
-        ' wd and ht hold the DPI, not the size. They are put back on the new img at the end.
-        wd = CInt(img.HorizontalResolution)
-        ht = CInt(img.VerticalResolution)
+        ' The DPI is put back on the new img at the end.
+        dpix = CInt(img.HorizontalResolution)
+        dpiy = CInt(img.VerticalResolution)
 
         Dim bmap As Bitmap = CType(img.Clone(), Bitmap)
         Try
@@ -67,7 +67,7 @@ Module ModuleFlooding
             img = CType(bmap.Clone(), Bitmap)
             If Not gt Is Nothing Then gt.Dispose()
             oldimg.Dispose()
-            img.SetResolution(wd, ht)
+            img.SetResolution(dpix, dpiy)
             ' gt drew on the old img, so it is rebuilt on the replacement.
             gt = Graphics.FromImage(img)
             bmap.Dispose()
@@ -90,10 +90,10 @@ Module ModuleFlooding
 
         Try
 
-            Dim i As Integer, ht As Integer, wd As Integer, ptr As IntPtr
+            Dim i As Integer, dpiy As Integer, dpix As Integer, ptr As IntPtr
 
-            wd = CInt(img.HorizontalResolution)
-            ht = CInt(img.VerticalResolution)
+            dpix = CInt(img.HorizontalResolution)
+            dpiy = CInt(img.VerticalResolution)
 
             Dim dc As IntPtr, temp_hdc As IntPtr, himg As IntPtr, f As IntPtr
 
@@ -143,7 +143,7 @@ Module ModuleFlooding
             Dim hbmp As Bitmap = Image.FromHbitmap(himg)
             img = CType(hbmp.Clone(), Bitmap)
             hbmp.Dispose()
-            img.SetResolution(wd, ht)
+            img.SetResolution(dpix, dpiy)
 
             i = DeleteObject(himg)
 

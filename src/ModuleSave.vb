@@ -31,7 +31,7 @@ Module ModuleSave
         Dim ImgOutPut As System.Drawing.Bitmap = Nothing
         Dim ImgToMerge As System.Drawing.Bitmap = Nothing
         Dim imgbackup As System.Drawing.Bitmap = Nothing
-        Dim ImgTrebleOutput As System.Drawing.Bitmap = Nothing
+        Dim ImgExistingOutput As System.Drawing.Bitmap = Nothing
         frmMain.PictureBox2.Cursor = Cursors.WaitCursor
         Dim myDecoder As System.Windows.Media.Imaging.TiffBitmapDecoder = Nothing
         Dim fs As FileStream = Nothing
@@ -49,27 +49,27 @@ Module ModuleSave
             ' countframeoutput.
             If savemode = "appendfront" Or savemode = "appendback" Then
                 If TiffdecoderON = True Then
-                    Dim myduration As System.Windows.Media.Imaging.BitmapCreateOptions = System.Windows.Media.Imaging.BitmapCreateOptions.None
+                    Dim mycreateoption As System.Windows.Media.Imaging.BitmapCreateOptions = System.Windows.Media.Imaging.BitmapCreateOptions.None
                     Dim mydecoderCacheoption As System.Windows.Media.Imaging.BitmapCacheOption = System.Windows.Media.Imaging.BitmapCacheOption.None
-                    Dim tmptifftempfolder As String = tempfoldertemp & IO.Path.DirectorySeparatorChar & "x" & Now.Ticks & ".tif"
+                    Dim tmptiffcopy As String = tempfoldertemp & IO.Path.DirectorySeparatorChar & "x" & Now.Ticks & ".tif"
                     ' The existing output file is decoded from a copy in the temp folder, so the
                     ' decoder's stream never holds outputfile open. outputfile is deleted and
                     ' replaced at the end.
-                    File.Copy(outputfile, tmptifftempfolder)
-                    fs = New FileStream(tmptifftempfolder, IO.FileMode.Open)
+                    File.Copy(outputfile, tmptiffcopy)
+                    fs = New FileStream(tmptiffcopy, IO.FileMode.Open)
                     ' With BitmapCacheOption.None the decoder reads frames from fs on demand. fs
                     ' therefore stays open until every existing page has been copied, and is
                     ' disposed only after the merge.
-                    myDecoder = New System.Windows.Media.Imaging.TiffBitmapDecoder(fs, myduration, mydecoderCacheoption)
+                    myDecoder = New System.Windows.Media.Imaging.TiffBitmapDecoder(fs, mycreateoption, mydecoderCacheoption)
                     countframeoutput = myDecoder.Frames.Count
                     Application.DoEvents()
                 Else
-                    ' Image.FromFile keeps outputfile open while ImgTrebleOutput lives. It is
+                    ' Image.FromFile keeps outputfile open while ImgExistingOutput lives. It is
                     ' disposed before outputfile is deleted at the end, and that order must be
                     ' kept.
-                    ImgTrebleOutput = Image.FromFile(outputfile)
-                    frameTImg = New FrameDimension(ImgTrebleOutput.FrameDimensionsList(0))
-                    countframeoutput = ImgTrebleOutput.GetFrameCount(frameTImg)
+                    ImgExistingOutput = Image.FromFile(outputfile)
+                    frameTImg = New FrameDimension(ImgExistingOutput.FrameDimensionsList(0))
+                    countframeoutput = ImgExistingOutput.GetFrameCount(frameTImg)
                     imgbackup = CType(imgx.Clone, Bitmap)
                     fd2 = New Drawing.Imaging.FrameDimension(imgbackup.FrameDimensionsList(0))
                 End If
@@ -260,14 +260,14 @@ Module ModuleSave
                         ImgOutPut = New Bitmap(ms)
 
                     Else
-                        ImgTrebleOutput.SelectActiveFrame(frameTImg, 0)
-                        ImgOutPut = CType(ImgTrebleOutput.Clone, Bitmap)
+                        ImgExistingOutput.SelectActiveFrame(frameTImg, 0)
+                        ImgOutPut = CType(ImgExistingOutput.Clone, Bitmap)
                     End If
 
 
                 Catch ex As Exception
-                    ImgTrebleOutput.SelectActiveFrame(frameTImg, 0)
-                    ImgOutPut = CType(ImgTrebleOutput.Clone, Bitmap)
+                    ImgExistingOutput.SelectActiveFrame(frameTImg, 0)
+                    ImgOutPut = CType(ImgExistingOutput.Clone, Bitmap)
                 End Try
 
 
@@ -301,13 +301,13 @@ Module ModuleSave
                             img128 = Nothing
                             GC.Collect()
                         Else
-                            ImgTrebleOutput.SelectActiveFrame(frameTImg, i)
-                            ImgToMerge = CType(ImgTrebleOutput.Clone, Bitmap)
+                            ImgExistingOutput.SelectActiveFrame(frameTImg, i)
+                            ImgToMerge = CType(ImgExistingOutput.Clone, Bitmap)
                         End If
 
                     Catch ex As Exception
-                        ImgTrebleOutput.SelectActiveFrame(frameTImg, i)
-                        ImgToMerge = CType(ImgTrebleOutput.Clone, Bitmap)
+                        ImgExistingOutput.SelectActiveFrame(frameTImg, i)
+                        ImgToMerge = CType(ImgExistingOutput.Clone, Bitmap)
                     End Try
 
                     If ImgToMerge.PixelFormat.Equals(System.Drawing.Imaging.PixelFormat.Format1bppIndexed) Then
@@ -504,12 +504,12 @@ Module ModuleSave
                             img128 = Nothing
                             GC.Collect()
                         Else
-                            ImgTrebleOutput.SelectActiveFrame(frameTImg, i)
-                            ImgToMerge = CType(ImgTrebleOutput.Clone, Bitmap)
+                            ImgExistingOutput.SelectActiveFrame(frameTImg, i)
+                            ImgToMerge = CType(ImgExistingOutput.Clone, Bitmap)
                         End If
                     Catch ex As Exception
-                        ImgTrebleOutput.SelectActiveFrame(frameTImg, i)
-                        ImgToMerge = CType(ImgTrebleOutput.Clone, Bitmap)
+                        ImgExistingOutput.SelectActiveFrame(frameTImg, i)
+                        ImgToMerge = CType(ImgExistingOutput.Clone, Bitmap)
                     End Try
 
                     If ImgToMerge.PixelFormat.Equals(System.Drawing.Imaging.PixelFormat.Format1bppIndexed) Then
@@ -540,9 +540,9 @@ Module ModuleSave
                 imgbackup.Dispose()
                 imgbackup = Nothing
             End If
-            If Not ImgTrebleOutput Is Nothing Then
-                ImgTrebleOutput.Dispose()
-                ImgTrebleOutput = Nothing
+            If Not ImgExistingOutput Is Nothing Then
+                ImgExistingOutput.Dispose()
+                ImgExistingOutput = Nothing
             End If
             If Not ImgOutPut Is Nothing Then
                 ImgOutPut.Dispose()
@@ -593,9 +593,9 @@ Module ModuleSave
                 imgbackup = Nothing
             End If
 
-            If Not ImgTrebleOutput Is Nothing Then
-                ImgTrebleOutput.Dispose()
-                ImgTrebleOutput = Nothing
+            If Not ImgExistingOutput Is Nothing Then
+                ImgExistingOutput.Dispose()
+                ImgExistingOutput = Nothing
             End If
 
             If Not ImgOutPut Is Nothing Then
@@ -691,18 +691,18 @@ Module ModuleSave
                         If quality1 < 5 Or quality1 > 100 Then
                             imgout.Save(outputfilename, Drawing.Imaging.ImageFormat.Jpeg)
                         Else
-                            Dim jgpEncoder As ImageCodecInfo = Nothing
-                            Dim jgpEncoders() As ImageCodecInfo = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders
-                            For n As Integer = 0 To jgpEncoders.Length - 1
-                                If jgpEncoders(n).MimeType = "image/jpeg" Then
-                                    jgpEncoder = jgpEncoders(n)
+                            Dim jpgEncoder As ImageCodecInfo = Nothing
+                            Dim jpgEncoders() As ImageCodecInfo = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders
+                            For n As Integer = 0 To jpgEncoders.Length - 1
+                                If jpgEncoders(n).MimeType = "image/jpeg" Then
+                                    jpgEncoder = jpgEncoders(n)
                                 End If
                             Next
                             Dim qualityEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
-                            Dim jgpencoderp As New EncoderParameters(1)
-                            Dim jgpqualencp As New EncoderParameter(qualityEncoder, CLng(quality1))
-                            jgpencoderp.Param(0) = jgpqualencp
-                            imgout.Save(outputfilename, jgpEncoder, jgpencoderp)
+                            Dim jpgencoderp As New EncoderParameters(1)
+                            Dim jpgqualencp As New EncoderParameter(qualityEncoder, CLng(quality1))
+                            jpgencoderp.Param(0) = jpgqualencp
+                            imgout.Save(outputfilename, jpgEncoder, jpgencoderp)
                         End If
 
                     Case Else : imgout.Save(outputfilename, Drawing.Imaging.ImageFormat.Tiff)
@@ -717,28 +717,28 @@ Module ModuleSave
             End Try
         Else 'tiff
             If File.Exists(outputfilename) Then
-                Dim form1 As FormSave = New FormSave
+                Dim saveprompt As FormSave = New FormSave
                 ' Append back is preselected. A Tag of "Append" or "Overwrite" sets the mode, and
                 ' an empty Tag cancels with -1. Any other Tag leaves append False, so the file is
                 ' overwritten.
-                form1.RadioButtonAppendBack.Checked = True
+                saveprompt.RadioButtonAppendBack.Checked = True
                 Dim z1 As String = outputfilename
                 ' Paths over 60 characters are shown as the file name only.
                 If outputfilename.Length > 60 Then
                     z1 = Path.GetFileName(outputfilename)
                 End If
-                form1.Label1.Text = z1 & " file already exists. " & ControlChars.CrLf & "Please select from one of the options:"
-                form1.Left = frmMain.Left + 100
-                form1.Top = frmMain.Top + 100
-                form1.ShowDialog()
+                saveprompt.Label1.Text = z1 & " file already exists. " & ControlChars.CrLf & "Please select from one of the options:"
+                saveprompt.Left = frmMain.Left + 100
+                saveprompt.Top = frmMain.Top + 100
+                saveprompt.ShowDialog()
                 ' appendfront follows the Append front button and matters only when append ends up
                 ' True.
-                appendfront = form1.RadioButtonAppendfront.Checked
-                If form1.Tag = "Append" Then
+                appendfront = saveprompt.RadioButtonAppendfront.Checked
+                If saveprompt.Tag = "Append" Then
                     append = True
-                ElseIf form1.Tag = "Overwrite" Then
+                ElseIf saveprompt.Tag = "Overwrite" Then
                     append = False
-                ElseIf form1.Tag = "" Then
+                ElseIf saveprompt.Tag = "" Then
                     frmMain.PictureBox2.Cursor = Cursors.Default
                     Return -1
                 End If

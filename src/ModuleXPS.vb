@@ -59,10 +59,10 @@ Module ModuleXPS
                 CType(curPage.Visual, FixedPage).UpdateLayout()
                 ' The WPF render passes through an in-memory BMP stream to become a System.Drawing
                 ' Bitmap.
-                Dim pngEncoder As BitmapEncoder = New BmpBitmapEncoder()
-                pngEncoder.Frames.Add(BitmapFrame.Create(bmj))
+                Dim bmpEncoder As BitmapEncoder = New BmpBitmapEncoder()
+                bmpEncoder.Frames.Add(BitmapFrame.Create(bmj))
                 Dim ms As New MemoryStream()
-                pngEncoder.Save(ms)
+                bmpEncoder.Save(ms)
                 If Not myframe Is Nothing Then myframe.Dispose() : myframe = Nothing
                 myframe = New Bitmap(ms)
                 ' Colour pages are redrawn onto a white 24bpp bitmap, so transparent areas come
@@ -104,7 +104,7 @@ Module ModuleXPS
                     frmMain.PictureBox2.Cursor = Cursors.Default
                     If Not ms Is Nothing Then ms.Dispose() : ms = Nothing
                     curPage.Dispose() : curPage = Nothing
-                    bmj = Nothing : pngEncoder = Nothing
+                    bmj = Nothing : bmpEncoder = Nothing
                     document.Close() : document = Nothing
                     frmMain.PictureBox2.Cursor = Cursors.Default
                     Return 0
@@ -143,7 +143,7 @@ Module ModuleXPS
 
                 If Not ms Is Nothing Then ms.Dispose() : ms = Nothing
                 curPage.Dispose() : curPage = Nothing
-                bmj = Nothing : pngEncoder = Nothing
+                bmj = Nothing : bmpEncoder = Nothing
 
             Next
             ' The Flush parameter closes the multi-frame file, and without it the TIFF stays
