@@ -420,13 +420,13 @@ Partial Public Class Form1
 
                         If mArray(index, 13) <> 0 Then
                             Try
-                            Dim _radius As Integer = CInt(mArray(index, 13))
+                            Dim bowheight As Integer = CInt(mArray(index, 13))
                             Dim reversearc As Boolean = False
                             ' A negative stored value only swaps the two endpoints, which bends
                             ' the arc to the other side. The height itself always uses the
                             ' absolute value.
-                            If _radius < 0 Then reversearc = True
-                            _radius = CInt(Math.Abs(_radius) * ratiox)
+                            If bowheight < 0 Then reversearc = True
+                            bowheight = CInt(Math.Abs(bowheight) * ratiox)
                             Dim pfrom, pto As PointF
                             If reversearc = False Then
                                 pfrom = mPaths(index).PathPoints(0)
@@ -435,36 +435,36 @@ Partial Public Class Form1
                                 pto = mPaths(index).PathPoints(0)
                                 pfrom = mPaths(index).GetLastPoint()
                             End If
-                            Dim i_length_path As Integer = CInt(Math.Sqrt((pto.X - pfrom.X) * (pto.X - pfrom.X) + (pto.Y - pfrom.Y) * (pto.Y - pfrom.Y)))
+                            Dim chordlength As Integer = CInt(Math.Sqrt((pto.X - pfrom.X) * (pto.X - pfrom.X) + (pto.Y - pfrom.Y) * (pto.Y - pfrom.Y)))
                             ' Acos only returns 0 to 180 degrees, so the sign of the Y difference
                             ' is applied two lines below. A perfectly horizontal rightward chord
                             ' gives 0 and is raised to 0.1. A zero-length chord gives NaN, which
                             ' fails the comparison and also ends up as 0.1.
-                            Dim angleradrotation As Single = Math.Acos((pto.X - pfrom.X) / i_length_path) * 180 / Math.PI
-                            If angleradrotation >= 0.1 Then
+                            Dim chordangle As Single = Math.Acos((pto.X - pfrom.X) / chordlength) * 180 / Math.PI
+                            If chordangle >= 0.1 Then
                             Else
-                                angleradrotation = 0.1
+                                chordangle = 0.1
                             End If
                             If (pto.Y - pfrom.Y) < 0 Then
-                                angleradrotation = 360 - angleradrotation
+                                chordangle = 360 - chordangle
                             End If
                             ' Arc height comes from the stored value times ratiox. Example: a
                             ' 200-unit chord with a stored value of 25 and ratiox 2 gives a height
                             ' of 50 and radius2 = (100*100 + 50*50) / 100 = 125.
-                            Dim radius2 As Integer = CInt(((i_length_path / 2) * (i_length_path / 2) + (_radius * _radius)) / (_radius * 2))
-                            Dim anglearc As Single = radius2 * 2
+                            Dim radius2 As Integer = CInt(((chordlength / 2) * (chordlength / 2) + (bowheight * bowheight)) / (bowheight * 2))
+                            Dim arcsize As Single = radius2 * 2
                             ' The sweep passed to AddArc is twice the half-angle whose cosine is
                             ' (radius2 - height) / radius2. In the same example, acos(75/125) is
                             ' about 53.1 degrees, so the sweep is about 106 degrees.
-                            Dim newradius As Integer = CInt(Math.Acos((radius2 - _radius) / radius2) * 180 / Math.PI * 2)
+                            Dim arclen As Integer = CInt(Math.Acos((radius2 - bowheight) / radius2) * 180 / Math.PI * 2)
                             ' The start angle is the chord direction plus 270, minus half the
                             ' sweep, so the arc is centred on the chord's normal.
-                            Dim angleradrotation2 As Single = angleradrotation + 270 - (newradius / 2)
+                            Dim startangle As Single = chordangle + 270 - (arclen / 2)
                             Dim path1 As GraphicsPath = New GraphicsPath()
                             ' The arc is built in a square anchored at pfrom, which places it in
                             ' the wrong spot. The translation below moves the arc's first point
                             ' exactly onto pfrom.
-                            path1.AddArc(New Rectangle(CInt(pfrom.X), CInt(pfrom.Y), CInt(anglearc), CInt(anglearc)), angleradrotation2, newradius)
+                            path1.AddArc(New Rectangle(CInt(pfrom.X), CInt(pfrom.Y), CInt(arcsize), CInt(arcsize)), startangle, arclen)
                             Dim _diffx As Integer = CInt(pfrom.X - path1.PathPoints(0).X)
                             Dim _diffy As Integer = CInt(pfrom.Y - path1.PathPoints(0).Y)
                             e.Graphics.TranslateTransform(_diffx, _diffy)

@@ -455,9 +455,9 @@ Partial Public Class Form1
                             Dim r2 As Integer = ((r1 / 2) * (r1 / 2) + value * value) / (value * 2)
                             Dim arcsize As Single = r2 * 2
                             Dim arclen As Integer = CInt(Math.Acos((r2 - value) / r2) * 180 / Math.PI * 2)
-                            Dim sweepangle As Single = angle + 270 - arclen / 2
+                            Dim startangle As Single = angle + 270 - arclen / 2
                             Dim ArcPath As New GraphicsPath
-                            ArcPath.AddArc(New Rectangle(pt1.X, pt1.Y, arcsize, arcsize), sweepangle, arclen)
+                            ArcPath.AddArc(New Rectangle(pt1.X, pt1.Y, arcsize, arcsize), startangle, arclen)
 
                             ' AddArc puts the circle's box at pt1, so the arc starts somewhere
                             ' else. This shift moves the arc's first point onto pt1. The shift

@@ -491,7 +491,7 @@ Partial Public Class Form1
     End Sub
 
     Public Sub convert2mono()
-        Dim objmageconverted As Bitmap
+        Dim convertedimage As Bitmap
         Dim resolutionh, resolutionv As Integer
         Try
 
@@ -500,35 +500,35 @@ Partial Public Class Form1
             resolutionh = ModuleGlobal.img.HorizontalResolution
             resolutionv = ModuleGlobal.img.VerticalResolution
 
-            Dim s2 As System.Windows.Media.Imaging.BitmapImage = New System.Windows.Media.Imaging.BitmapImage
-            s2.BeginInit()
+            Dim pageimage As System.Windows.Media.Imaging.BitmapImage = New System.Windows.Media.Imaging.BitmapImage
+            pageimage.BeginInit()
 
-            Dim ms45 As System.IO.MemoryStream
+            Dim pngstream As System.IO.MemoryStream
 
-            ms45 = New MemoryStream
+            pngstream = New MemoryStream
 
-            ModuleGlobal.img.Save(ms45, System.Drawing.Imaging.ImageFormat.Png)
+            ModuleGlobal.img.Save(pngstream, System.Drawing.Imaging.ImageFormat.Png)
             ' Save leaves the stream at its end; without rewinding, the decoder would read
             ' nothing.
-            ms45.Position = 0
-            s2.StreamSource = ms45
-            s2.EndInit()
+            pngstream.Position = 0
+            pageimage.StreamSource = pngstream
+            pageimage.EndInit()
 
-            s2.DecodePixelWidth = s2.PixelWidth
-            s2.DecodePixelHeight = s2.PixelHeight
+            pageimage.DecodePixelWidth = pageimage.PixelWidth
+            pageimage.DecodePixelHeight = pageimage.PixelHeight
 
             Dim msconverted As New MemoryStream
 
-            Dim TiffEncoder2 = New System.Windows.Media.Imaging.TiffBitmapEncoder()
+            Dim tiffencoder = New System.Windows.Media.Imaging.TiffBitmapEncoder()
 
             ' CCITT Group 4 stores only 1-bit images, so this option is what turns the page
             ' black-and-white; the PNG round trip only hands the current page to WPF.
-            TiffEncoder2.Compression = System.Windows.Media.Imaging.TiffCompressOption.Ccitt4
+            tiffencoder.Compression = System.Windows.Media.Imaging.TiffCompressOption.Ccitt4
 
-            TiffEncoder2.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(s2))
+            tiffencoder.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(pageimage))
 
 
-            TiffEncoder2.Save(msconverted)
+            tiffencoder.Save(msconverted)
 
             Application.DoEvents()
 
@@ -542,15 +542,15 @@ Partial Public Class Form1
             ModuleGlobal.gt.Dispose()
             ModuleGlobal.gt = Nothing
 
-            objmageconverted = New Bitmap(msconverted)
+            convertedimage = New Bitmap(msconverted)
             ' The decoded TIFF is an indexed bitmap and Graphics.FromImage throws on indexed
             ' formats, so the result is redrawn into a 24 bpp bitmap that gt can draw on.
-            ModuleGlobal.img = New Bitmap(objmageconverted.Width, objmageconverted.Height, PixelFormat.Format24bppRgb)
+            ModuleGlobal.img = New Bitmap(convertedimage.Width, convertedimage.Height, PixelFormat.Format24bppRgb)
             ModuleGlobal.gt = Graphics.FromImage(ModuleGlobal.img)
 
-            ModuleGlobal.gt.DrawImage(objmageconverted, New Rectangle(0, 0, objmageconverted.Width, objmageconverted.Height), New Rectangle(0, 0, objmageconverted.Width, objmageconverted.Height), GraphicsUnit.Pixel)
+            ModuleGlobal.gt.DrawImage(convertedimage, New Rectangle(0, 0, convertedimage.Width, convertedimage.Height), New Rectangle(0, 0, convertedimage.Width, convertedimage.Height), GraphicsUnit.Pixel)
             ModuleGlobal.img.SetResolution(resolutionh, resolutionv)
-            objmageconverted.Dispose()
+            convertedimage.Dispose()
 
         Catch ex As Exception
 

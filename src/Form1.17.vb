@@ -331,7 +331,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Builds a 0/1 mask in arr from img, with 1 for any pixel that is not opaque white. It whitens
-    ''' column 0 and row 0, then runs four grid passes of iterate whose cell size follows the
+    ''' column 0 and row 0, then runs four grid passes of despecklepass whose cell size follows the
     ''' horizontal resolution. img is replaced only when every pass returns True. Returns False if
     ''' the bitmap cannot be locked or an exception occurs.
     ''' </summary>
@@ -342,10 +342,10 @@ Partial Public Class Form1
         Dim vhres, vvres As Integer
         Dim c As Color
         Dim bmData As BitmapData
-        Dim stride As Integer
+        Dim pixeloffset As Integer
         Dim ipix As Integer
-        Dim medians As Integer
-        Dim scansize As Integer
+        Dim cellwidth As Integer
+        Dim cellheight As Integer
         Dim pixelX As Integer
         Dim vsaved As Boolean
 
@@ -362,7 +362,7 @@ Partial Public Class Form1
 
         ' set resolution to original
         bmpdespeck.SetResolution(vhres, vvres)
-        stride = 0
+        pixeloffset = 0
         ipix = 0
         ' get pixels to process
         ' create rectangle to translate
@@ -380,10 +380,10 @@ Partial Public Class Form1
                 For x = 0 To bmpdespeck.Width - 1
                     ' A bitmap made with New Bitmap(img) is 32 bits per pixel ARGB, so each pixel
                     ' is 4 bytes and a row starts every Stride bytes.
-                    stride = y * bmData.Stride + x * 4
+                    pixeloffset = y * bmData.Stride + x * 4
                     'Here we're going to access the raw pixels of the original image, that we know consist of 4 bytes per pixel.
                     c = Color.FromArgb(System.Runtime.InteropServices.Marshal.ReadInt32(bmData.Scan0, _
-                    stride + 0))
+                    pixeloffset + 0))
                     ipix = c.ToArgb
 
                     ' -1 is the ARGB value of opaque white. Near-white or transparent pixels also
@@ -414,8 +414,8 @@ Partial Public Class Form1
                     bmpdespeck.SetPixel(x, 0, Color.White)
                 End If
             Next
-            medians = 1
-            scansize = 1
+            cellwidth = 1
+            cellheight = 1
             vsaved = False
             ' Resolution divided by 100 and rounded with banker's rounding: 72 or 100 dpi gives 1,
             ' 150 or 250 gives 2, 300 gives 3, 400 gives 4. Any other result runs no pass and
@@ -426,57 +426,57 @@ Partial Public Class Form1
                 ' Cell sizes by resolution: 100 dpi gives 3 by 3 with offsets 0 and 2; 200 dpi
                 ' gives 8 by 8 with offset 4; 300 dpi gives 18 by 18 with offset 6; 400 dpi gives
                 ' 32 by 32 with offset 8.
-                medians = CInt(vhres * 3 / 100)
-                scansize = CInt(vvres * 3 / 100)
+                cellwidth = CInt(vhres * 3 / 100)
+                cellheight = CInt(vvres * 3 / 100)
                 ' Four passes on shifted grids. A speck cut by one pass's cell boundary can fall
                 ' inside a cell on a later pass. Each pass runs only if the one before it returned
                 ' True.
-                vsaved = iterate(medians, scansize, 0, 0)
+                vsaved = despecklepass(cellwidth, cellheight, 0, 0)
                 If vsaved Then
-                    vsaved = iterate(medians, scansize, 0, 2)
+                    vsaved = despecklepass(cellwidth, cellheight, 0, 2)
                     If vsaved Then
-                        vsaved = iterate(medians, scansize, 2, 0)
+                        vsaved = despecklepass(cellwidth, cellheight, 2, 0)
                         If vsaved Then
-                            vsaved = iterate(medians, scansize, 2, 2)
+                            vsaved = despecklepass(cellwidth, cellheight, 2, 2)
                         End If
                     End If
                 End If
             ElseIf pixelX = 2 Then
-                medians = CInt(vhres * 4 / 100)
-                scansize = CInt(vvres * 4 / 100)
-                vsaved = iterate(medians, scansize, 0, 0)
+                cellwidth = CInt(vhres * 4 / 100)
+                cellheight = CInt(vvres * 4 / 100)
+                vsaved = despecklepass(cellwidth, cellheight, 0, 0)
                 If vsaved Then
-                    vsaved = iterate(medians, scansize, 0, 4)
+                    vsaved = despecklepass(cellwidth, cellheight, 0, 4)
                     If vsaved Then
-                        vsaved = iterate(medians, scansize, 4, 0)
+                        vsaved = despecklepass(cellwidth, cellheight, 4, 0)
                         If vsaved Then
-                            vsaved = iterate(medians, scansize, 4, 4)
+                            vsaved = despecklepass(cellwidth, cellheight, 4, 4)
                         End If
                     End If
                 End If
             ElseIf pixelX = 3 Then
-                medians = CInt(vhres * 6 / 100)
-                scansize = CInt(vvres * 6 / 100)
-                vsaved = iterate(medians, scansize, 0, 0)
+                cellwidth = CInt(vhres * 6 / 100)
+                cellheight = CInt(vvres * 6 / 100)
+                vsaved = despecklepass(cellwidth, cellheight, 0, 0)
                 If vsaved Then
-                    vsaved = iterate(medians, scansize, 0, 6)
+                    vsaved = despecklepass(cellwidth, cellheight, 0, 6)
                     If vsaved Then
-                        vsaved = iterate(medians, scansize, 6, 0)
+                        vsaved = despecklepass(cellwidth, cellheight, 6, 0)
                         If vsaved Then
-                            vsaved = iterate(medians, scansize, 6, 6)
+                            vsaved = despecklepass(cellwidth, cellheight, 6, 6)
                         End If
                     End If
                 End If
             ElseIf pixelX = 4 Then
-                medians = CInt(vhres * 8 / 100)
-                scansize = CInt(vvres * 8 / 100)
-                vsaved = iterate(medians, scansize, 0, 0)
+                cellwidth = CInt(vhres * 8 / 100)
+                cellheight = CInt(vvres * 8 / 100)
+                vsaved = despecklepass(cellwidth, cellheight, 0, 0)
                 If vsaved Then
-                    vsaved = iterate(medians, scansize, 0, 8)
+                    vsaved = despecklepass(cellwidth, cellheight, 0, 8)
                     If vsaved Then
-                        vsaved = iterate(medians, scansize, 8, 0)
+                        vsaved = despecklepass(cellwidth, cellheight, 8, 0)
                         If vsaved Then
-                            vsaved = iterate(medians, scansize, 8, 8)
+                            vsaved = despecklepass(cellwidth, cellheight, 8, 8)
                         End If
                     End If
                 End If
@@ -515,35 +515,35 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Scans the arr mask in a grid of stpsx by stpsy cells, starting at (startx, starty). A cell
-    ''' is erased in both bmpdespeck and arr when its one-pixel frame is white (0) and fewer than
-    ''' jmax of its interior pixels are set. Any exception returns False, which stops the remaining
-    ''' passes in despeckle.
+    ''' Scans the arr mask in a grid of cellwidth by cellheight cells, starting at (startx, starty).
+    ''' A cell is erased in both bmpdespeck and arr when its one-pixel frame is white (0) and fewer
+    ''' than jmax of its interior pixels are set. Any exception returns False, which stops the
+    ''' remaining passes in despeckle.
     ''' </summary>
-    Public Function iterate(ByVal stpsx As Integer, ByVal stpsy As Integer, ByVal startx As Integer, ByVal starty As Integer) As Boolean
+    Public Function despecklepass(ByVal cellwidth As Integer, ByVal cellheight As Integer, ByVal startx As Integer, ByVal starty As Integer) As Boolean
         Dim i As Integer = 0
         Dim px As Integer
         ' determine size of radius to search for
-        Dim jmax As Integer = CInt((stpsx * stpsy / 2) + 1)
+        Dim jmax As Integer = CInt((cellwidth * cellheight / 2) + 1)
         Dim j As Integer
         Dim yy As Integer
-        Dim vexitscan As Boolean
+        Dim framewhite As Boolean
         Dim vcount As Integer
 
         Try
 
-            ' Both loops include Height and Width, and reads reach stpsx + 1 and stpsy + 1 past i
-            ' and j. arr must cover that margin beyond the bitmap, or the pass ends with False.
-            For j = starty To bmpdespeck.Height Step stpsy
-                For i = startx To bmpdespeck.Width Step stpsx
+            ' Both loops include Height and Width, and reads reach cellwidth + 1 and cellheight + 1
+            ' past i and j. arr must cover that margin beyond the bitmap, or the pass ends with False.
+            For j = starty To bmpdespeck.Height Step cellheight
+                For i = startx To bmpdespeck.Width Step cellwidth
                     ' Quick test on the cell's top-left 2 by 2 corner. Each of its two columns
                     ' needs a white pixel before the interior is counted.
                     If arr(i, j) = 0 Or arr(i, j + 1) = 0 Then
                         If arr(i + 1, j) = 0 Or arr(i + 1, j + 1) = 0 Then
                             ' scan internal pixels
                             px = 0
-                            For xx = 1 To stpsx
-                                For yy = 1 To stpsy
+                            For xx = 1 To cellwidth
+                                For yy = 1 To cellheight
                                     '' count total pixels
                                     px += arr(i + xx, j + yy)
                                 Next
@@ -551,55 +551,55 @@ Partial Public Class Form1
                             ' An interior with no set pixels has nothing to erase and is skipped.
                             If px > 0 Then
                                 ' scan outer pixels
-                                vexitscan = True
+                                framewhite = True
                                 ' All four frame corners must be white before the edges are
                                 ' walked.
-                                If arr(i, j) = 0 And arr(i + stpsx + 1, j) = 0 And arr(i, j + stpsy + 1) = 0 And arr(i + stpsx + 1, j + stpsy + 1) = 0 Then
+                                If arr(i, j) = 0 And arr(i + cellwidth + 1, j) = 0 And arr(i, j + cellheight + 1) = 0 And arr(i + cellwidth + 1, j + cellheight + 1) = 0 Then
                                     ' first check for x axis line
-                                    For xx = 1 To stpsx
+                                    For xx = 1 To cellwidth
                                         ' Top edge checks rows j and j + 1, bottom edge rows j +
-                                        ' stpsy + 1 and j + stpsy. A column dark in both rows
+                                        ' cellheight + 1 and j + cellheight. A column dark in both rows
                                         ' means something crosses the frame, so the cell is kept.
                                         If arr(i + xx, j) = 0 Or arr(i + xx, j + 1) = 0 Then
                                         Else
-                                            vexitscan = False
+                                            framewhite = False
                                             Exit For
                                         End If
-                                        If arr(i + xx, j + stpsy + 1) = 0 Or arr(i + xx, j + stpsy) = 0 Then
+                                        If arr(i + xx, j + cellheight + 1) = 0 Or arr(i + xx, j + cellheight) = 0 Then
                                         Else
-                                            vexitscan = False
+                                            framewhite = False
                                             Exit For
                                         End If
                                     Next
-                                    If vexitscan Then
+                                    If framewhite Then
                                         ' check for y axis line
-                                        For yy = 1 To stpsy
+                                        For yy = 1 To cellheight
                                             ' Same test for the left and right edges, using column
                                             ' pairs.
                                             If arr(i, j + yy) = 0 Or arr(i + 1, j + yy) = 0 Then
                                             Else
-                                                vexitscan = False
+                                                framewhite = False
                                                 Exit For
                                             End If
-                                            If arr(i + stpsx + 1, j + yy) = 0 Or arr(i + stpsx, j + yy) = 0 Then
+                                            If arr(i + cellwidth + 1, j + yy) = 0 Or arr(i + cellwidth, j + yy) = 0 Then
                                             Else
-                                                vexitscan = False
+                                                framewhite = False
                                                 Exit For
                                             End If
                                         Next
                                     End If
-                                    If vexitscan Then
+                                    If framewhite Then
                                         ' process small specks
                                         vcount = 0
-                                        For xx = 1 To stpsx
-                                            For yy = 1 To stpsy
+                                        For xx = 1 To cellwidth
+                                            For yy = 1 To cellheight
                                                 If arr(i + xx, j + yy) = 1 Then vcount += 1
                                             Next
                                         Next
                                         If vcount > 0 And vcount < jmax Then
                                             ' erase speck
-                                            For xx = 1 To stpsx
-                                                For yy = 1 To stpsy
+                                            For xx = 1 To cellwidth
+                                                For yy = 1 To cellheight
                                                     If arr(i + xx, j + yy) = 1 Then
                                                         ' Bitmap and mask change together, so later passes
                                                         ' on a shifted grid see the erased pixels as white.

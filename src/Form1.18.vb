@@ -480,7 +480,7 @@ Partial Public Class Form1
         currentitem = 0
     End Sub
 
-    Private Sub SaveClipboardImageToFilespecifyResolution_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveClipboardImageToFile.Click
+    Private Sub SaveClipboardImageToFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveClipboardImageToFile.Click
         clearscreen()
         saveclipboardimage()
     End Sub

@@ -72,14 +72,14 @@ Partial Public Class Form1
 
     Function initiatemodifications() As Boolean
         clearscreen()
-        Dim cX As Integer = 0
+        Dim instances As Integer = 0
         Dim p As System.Diagnostics.Process
         ' Counts running processes with this name. Any count above one means another instance is
         ' running, and the menu is blocked.
         For Each p In System.Diagnostics.Process.GetProcessesByName("ZalraRo")
-            cX = cX + 1
+            instances = instances + 1
         Next
-        If cX > 1 Then
+        If instances > 1 Then
             MessageBox.Show("Reformat functions are not available if more than one ZalraRo instance is open.", "Markup and reformat", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
@@ -374,10 +374,10 @@ Partial Public Class Form1
         ' Angles outside -90..89 end the handler with the page unchanged. The backup from
         ' startfilemodification has already been written.
         If a > 89 Or a < -90 Then Exit Sub
+        Dim w As Integer
+        w = img.Width
         Dim h As Integer
-        h = img.Width
-        Dim b As Integer
-        b = img.Height
+        h = img.Height
 
         Dim cc As Single = 0
         Dim x, y As Integer
@@ -395,19 +395,19 @@ Partial Public Class Form1
         If a > 0 Then
             Dim relPt0, relPt1, relPt2 As PointF
             relPt0 = New PointF(0, 0)
-            relPt1 = New PointF(Cos(cc) * h, Sin(cc) * h)
-            relPt2 = New PointF(-Sin(cc) * b, Cos(cc) * b)
+            relPt1 = New PointF(Cos(cc) * w, Sin(cc) * w)
+            relPt2 = New PointF(-Sin(cc) * h, Cos(cc) * h)
 
-            ' The canvas is the bounding box of the turned page: width Cos*h + Sin*b, height Sin*h
-            ' + Cos*b. Example: h = 1000, b = 2000, a = 3 gives about 1103 x 2050. Option Strict
+            ' The canvas is the bounding box of the turned page: width Cos*w + Sin*h, height Sin*w
+            ' + Cos*h. Example: w = 1000, h = 2000, a = 3 gives about 1103 x 2050. Option Strict
             ' Off rounds these Single sizes to Integer.
-            imgtemp = New Drawing.Bitmap(relPt1.X - relPt2.X, relPt1.Y + Cos(cc) * b, PixelFormat.Format24bppRgb)
+            imgtemp = New Drawing.Bitmap(relPt1.X - relPt2.X, relPt1.Y + Cos(cc) * h, PixelFormat.Format24bppRgb)
             g = Graphics.FromImage(imgtemp)
             g.Clear(Color.White)
 
             ' For a positive angle relPt2.X is negative, so the lower-left corner would land left
-            ' of the canvas. Shifting right by Sin*b keeps the whole page inside.
-            g.TranslateTransform(Sin(cc) * b, 0)
+            ' of the canvas. Shifting right by Sin*h keeps the whole page inside.
+            g.TranslateTransform(Sin(cc) * h, 0)
             ' The three points are the targets of the upper-left, upper-right and lower-left
             ' corners, so DrawImage both rotates and places the page. Corners the page does not
             ' cover keep the white from Clear.
@@ -416,19 +416,19 @@ Partial Public Class Form1
         Else
             Dim relPt0, relPt1, relPt2 As PointF
             relPt0 = New PointF(0, 0)
-            relPt1 = New PointF(Cos(cc) * h, Sin(cc) * h)
-            relPt2 = New PointF(-Sin(cc) * b, Cos(cc) * b)
+            relPt1 = New PointF(Cos(cc) * w, Sin(cc) * w)
+            relPt2 = New PointF(-Sin(cc) * h, Cos(cc) * h)
 
 
-            ' Here Sin is negative, so -Sin*b and -Sin*h are positive. The box has the same size
+            ' Here Sin is negative, so -Sin*h and -Sin*w are positive. The box has the same size
             ' as in the other branch, written with the sign flipped.
-            imgtemp = New Drawing.Bitmap(-Sin(cc) * b + Cos(cc) * h, Cos(cc) * b - Sin(cc) * h, PixelFormat.Format24bppRgb)
+            imgtemp = New Drawing.Bitmap(-Sin(cc) * h + Cos(cc) * w, Cos(cc) * h - Sin(cc) * w, PixelFormat.Format24bppRgb)
 
             g = Graphics.FromImage(imgtemp)
             g.Clear(Color.White)
             ' For a negative angle relPt1.Y is negative, so the page would rise above the canvas.
-            ' Shifting down by -Sin*h brings it back.
-            g.TranslateTransform(0, -Sin(cc) * h)
+            ' Shifting down by -Sin*w brings it back.
+            g.TranslateTransform(0, -Sin(cc) * w)
             g.DrawImage(img, {relPt0, relPt1, relPt2})
             g.ResetTransform()
 
@@ -577,7 +577,7 @@ Partial Public Class Form1
             PictureBox2.BackgroundImage = Nothing
         End If
     End Sub
-    Private Sub Make25TransparentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransparencyToolStripMenuItem.Click
+    Private Sub TransparencyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TransparencyToolStripMenuItem.Click
 
         If startfilemodification() = False Then Exit Sub
 

@@ -154,12 +154,12 @@ Partial Public Class Form1
         frmHelp.TextBox1.SelectionLength = 0
         frmHelp.ShowDialog()
     End Sub
-    Private Sub ToolStripMenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyFilename.Click
+    Private Sub CopyFilename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyFilename.Click
         clearscreen()
         ' Clipboard.SetText throws when given Nothing or an empty string, so with no file open
         ' nothing is copied.
         If currentfile = "" Then Exit Sub
-        Clipboard.SetText((currentfile))
+        Clipboard.SetText(currentfile)
     End Sub
     ' Functions
     Public Sub helpmessage(ByVal txt As String, ByVal clr As Integer, ByVal notused As Integer)
@@ -312,8 +312,8 @@ Partial Public Class Form1
             frmMain.reporterror("E511", exc.Message)
         End Try
     End Sub
-    Private Sub RestoreA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Undo2Backups.Click
-        Dim currentfile As String
+    Private Sub Undo2Backups_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Undo2Backups.Click
+        Dim versionfile As String
         Dim totalfiles As Integer = 0
         Try
             Dim counter As Integer
@@ -325,8 +325,8 @@ Partial Public Class Form1
             Do
                 ' Backup names are the one-based page number plus 100000, then the version. Page
                 ' index 4, version 2 gives "100005_2.tif".
-                currentfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_" & counter.ToString & ".tif"
-                If File.Exists(currentfile) = False Then
+                versionfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_" & counter.ToString & ".tif"
+                If File.Exists(versionfile) = False Then
                     totalfiles = counter - 1
                     Exit Do
                 End If
@@ -386,7 +386,7 @@ Partial Public Class Form1
                     End Try
                 Case Else
                     Dim nump As Integer = CInt(Val(frmundo.Tag))
-                    currentfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_" & nump.ToString & ".tif"
+                    versionfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_" & nump.ToString & ".tif"
                     Try
                         ' The picture box is cleared before img is disposed, so it no longer holds
                         ' the bitmap being released.
@@ -413,7 +413,7 @@ Partial Public Class Form1
                     mCount = 0
                     ' A Bitmap built from a file keeps that file open until the bitmap is
                     ' disposed.
-                    img = New Bitmap(currentfile)
+                    img = New Bitmap(versionfile)
                     If img.HorizontalResolution < 1 Then img.SetResolution(pagehres, pagevres)
                     size_it_zoom()
                     frmMain.PictureBox2.Refresh()
@@ -463,7 +463,7 @@ Partial Public Class Form1
         Next
     End Sub
     Private Sub ContextMenuStripUndo_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStripUndo.Opening
-        Dim currentfile As String
+        Dim versionfile As String
         '---
         clearscreen()
         ' "Delete all" needs at least two objects; "delete last" needs one.
@@ -478,8 +478,8 @@ Partial Public Class Form1
             Deletelastobject.Enabled = False
         End If
         ' Version _1 has to exist before either restore item is enabled.
-        currentfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_1.tif"
-        If File.Exists(currentfile) = True Then
+        versionfile = tempfolderpages & (100000 + currentpage + 1).ToString & "_1.tif"
+        If File.Exists(versionfile) = True Then
             Undo2Backups.Enabled = True
             RestorePage.Enabled = True
         Else

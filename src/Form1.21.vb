@@ -88,24 +88,24 @@ Partial Public Class Form1
 
             Dim bits2 As Integer = Image.GetPixelFormatSize(img.PixelFormat)
             Dim targetbitmap As Bitmap = Nothing
-            Dim notUsed As Graphics = Nothing
+            Dim targetgraphics As Graphics = Nothing
             ' A 32-bit img is drawn onto a white 24-bit bitmap, so transparent areas come out
             ' white. The resolution is copied because a new Bitmap does not take img's DPI.
             If (bits2 = 32 And sourcebits <> 32) Then
                 Dim hres As Integer = CInt(img.HorizontalResolution)
                 Dim vres As Integer = CInt(img.VerticalResolution)
                 targetbitmap = New Bitmap(img.Width, img.Height, Imaging.PixelFormat.Format24bppRgb)
-                notUsed = Graphics.FromImage(targetbitmap)
-                notUsed.Clear(Color.White)
+                targetgraphics = Graphics.FromImage(targetbitmap)
+                targetgraphics.Clear(Color.White)
                 Dim rectsource = New Rectangle(0, 0, img.Width, img.Height)
-                notUsed.DrawImage(img, rectsource, rectsource, GraphicsUnit.Pixel)
+                targetgraphics.DrawImage(img, rectsource, rectsource, GraphicsUnit.Pixel)
                 targetbitmap.SetResolution(hres, vres)
                 targetbitmap.Save(sourcename, codecinfo, eps)
                 Application.DoEvents()
                 targetbitmap.Dispose()
                 targetbitmap = Nothing
-                notUsed.Dispose()
-                notUsed = Nothing
+                targetgraphics.Dispose()
+                targetgraphics = Nothing
             Else
                 img.Save(sourcename, codecinfo, eps)
             End If
@@ -237,7 +237,7 @@ Partial Public Class Form1
         startpointB.Y = e.Y
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executemarkups.Click
+    Private Sub Executemarkups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executemarkups.Click
 
         ' Does nothing when there are no pending markups.
         If mCount > 0 Then
@@ -246,7 +246,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegenerateObjects.Click
+    Private Sub RegenerateObjects_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegenerateObjects.Click
         ' Restores the markup count saved in lastmcount, so the repaint draws those objects again.
         mCount = lastmcount
 
@@ -288,8 +288,8 @@ Partial Public Class Form1
                     targetFileName = svD.FileName
                     extensionName = Path.GetExtension(targetFileName).ToLower
                     Dim validflag As Boolean = False
-                    Dim valideextensions() As String = {".tif", ".bmp", ".png", ".jpg", ".gif", ".jpeg", ".tiff"}
-                    If Array.IndexOf(valideextensions, extensionName) >= 0 Then
+                    Dim validextensions() As String = {".tif", ".bmp", ".png", ".jpg", ".gif", ".jpeg", ".tiff"}
+                    If Array.IndexOf(validextensions, extensionName) >= 0 Then
                         validflag = True
                     End If
                     fileName = Path.GetFileName(targetFileName)

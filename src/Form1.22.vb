@@ -117,8 +117,8 @@ Partial Public Class Form1
             Loop
             Dim info As System.Drawing.Imaging.ImageCodecInfo = Nothing
             Dim frames As System.Drawing.Imaging.FrameDimension = Nothing
-            Dim Encoder As System.Drawing.Imaging.Encoder
-            Dim EncoderParameters As System.Drawing.Imaging.EncoderParameters
+            Dim encoderSaveFlag As System.Drawing.Imaging.Encoder
+            Dim paramsAddPage As System.Drawing.Imaging.EncoderParameters
             ' If several encoders report image/tiff, the last one wins.
             For Each ice As ImageCodecInfo In ImageCodecInfo.GetImageEncoders
                 If ice.MimeType = "image/tiff" Then info = ice
@@ -126,37 +126,37 @@ Partial Public Class Form1
             ' The SaveFlag encoder drives the multi-page protocol. Save with MultiFrame opens the
             ' output with the first page, each SaveAdd with FrameDimensionPage appends a page, and
             ' SaveAdd with Flush closes the file. The steps must run in that order.
-            Encoder = New System.Drawing.Imaging.Encoder(System.Drawing.Imaging.Encoder.SaveFlag.Guid)
+            encoderSaveFlag = New System.Drawing.Imaging.Encoder(System.Drawing.Imaging.Encoder.SaveFlag.Guid)
             Dim encoderCompression As New System.Drawing.Imaging.Encoder(System.Drawing.Imaging.Encoder.Compression.Guid)
-            EncoderParameters = New EncoderParameters(2)
-            EncoderParameters.Param(0) = New EncoderParameter(Encoder, Imaging.EncoderValue.FrameDimensionPage)
+            paramsAddPage = New EncoderParameters(2)
+            paramsAddPage.Param(0) = New EncoderParameter(encoderSaveFlag, Imaging.EncoderValue.FrameDimensionPage)
 
-            Dim EncoderParameters3 As New EncoderParameters(1)
-            EncoderParameters3.Param(0) = New EncoderParameter(Encoder, Imaging.EncoderValue.Flush)
+            Dim paramsFlush As New EncoderParameters(1)
+            paramsFlush.Param(0) = New EncoderParameter(encoderSaveFlag, Imaging.EncoderValue.Flush)
 
             ' Save the multi page (multi frame) file.
-            Dim EncoderParameters2 As New EncoderParameters(2)
+            Dim paramsFirstPage As New EncoderParameters(2)
 
-            EncoderParameters2.Param(1) = New EncoderParameter(Encoder, Imaging.EncoderValue.MultiFrame)
-            Dim img2 As Bitmap = Nothing
-            Dim img As Bitmap = Nothing
-            img = New Bitmap(filelist(0))
-            ' img2 owns the open multi-page output, and every later page is appended through it.
-            ' It must not be disposed until after the Flush. img only carries the page being
+            paramsFirstPage.Param(1) = New EncoderParameter(encoderSaveFlag, Imaging.EncoderValue.MultiFrame)
+            Dim outputimg As Bitmap = Nothing
+            Dim pageimg As Bitmap = Nothing
+            pageimg = New Bitmap(filelist(0))
+            ' outputimg owns the open multi-page output, and every later page is appended through it.
+            ' It must not be disposed until after the Flush. pageimg only carries the page being
             ' added.
-            img2 = img.Clone
+            outputimg = pageimg.Clone
             Me.Cursor = Cursors.WaitCursor
 
             ' CCITT4 is used only for 1-bit bilevel pages, and every other pixel format gets LZW.
             ' Compression is chosen per page, so a folder with both scanned black-and-white and
             ' colour files still merges.
-            If img2.PixelFormat.Equals(Imaging.PixelFormat.Format1bppIndexed) Then
-                EncoderParameters2.Param(0) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionCCITT4)
+            If outputimg.PixelFormat.Equals(Imaging.PixelFormat.Format1bppIndexed) Then
+                paramsFirstPage.Param(0) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionCCITT4)
             Else
-                EncoderParameters2.Param(0) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionLZW)
+                paramsFirstPage.Param(0) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionLZW)
             End If
 
-            img2.Save(FileName, info, EncoderParameters2)
+            outputimg.Save(FileName, info, paramsFirstPage)
 
             ' maxp is the last index, so the loop appends pages 2 to n. With 12 files maxp is 11,
             ' and progress shows "1 of 11" through "11 of 11". Progress is only shown when there
@@ -168,35 +168,35 @@ Partial Public Class Form1
                 End If
 
                 Try
-                    ' The first pass disposes the Bitmap loaded from filelist(0), which img2 was
+                    ' The first pass disposes the Bitmap loaded from filelist(0), which outputimg was
                     ' cloned from. After that, each pass disposes the previous page before loading
                     ' the next.
-                    img.Dispose()
+                    pageimg.Dispose()
                 Catch ex As Exception
                 End Try
 
 
-                img = Image.FromFile(filelist(k))
-                If img.PixelFormat.Equals(Imaging.PixelFormat.Format1bppIndexed) Then
-                    EncoderParameters.Param(1) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionCCITT4)
+                pageimg = Image.FromFile(filelist(k))
+                If pageimg.PixelFormat.Equals(Imaging.PixelFormat.Format1bppIndexed) Then
+                    paramsAddPage.Param(1) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionCCITT4)
                 Else
-                    EncoderParameters.Param(1) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionLZW)
+                    paramsAddPage.Param(1) = New EncoderParameter(encoderCompression, Imaging.EncoderValue.CompressionLZW)
                 End If
 
-                img2.SaveAdd(img, EncoderParameters)
+                outputimg.SaveAdd(pageimg, paramsAddPage)
             Next
             ' Without this Flush the TIFF is left open and incomplete.
-            img2.SaveAdd(EncoderParameters3)
+            outputimg.SaveAdd(paramsFlush)
             Me.Cursor = Cursors.Default
             helpmessage(" Done, please review output", 0, 0)
 
             Try
-                img.Dispose()
+                pageimg.Dispose()
             Catch ex As Exception
 
             End Try
             Try
-                img2.Dispose()
+                outputimg.Dispose()
             Catch ex As Exception
             End Try
         Catch ex As Exception
@@ -245,10 +245,10 @@ Partial Public Class Form1
 
     Private Sub OpenTemporaryFolders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenTemporaryFolders.Click
         frmMain.helpmessage(" Do not delete temporary files. " & vbCrLf & " System regularly clears the files.", 0, 0)
-        Dim fvariable As New OpenFileDialog
+        Dim folderdialog As New OpenFileDialog
         ' The dialog is only for browsing the temporary folder; the chosen file is not used.
-        fvariable.InitialDirectory = tempfolder
-        fvariable.ShowDialog()
+        folderdialog.InitialDirectory = tempfolder
+        folderdialog.ShowDialog()
 
     End Sub
 
@@ -258,9 +258,9 @@ Partial Public Class Form1
             Dim errorlogfile As String = System.IO.Path.GetTempPath & IO.Path.DirectorySeparatorChar & "errorlog.txt"
             ' Starting a document path opens it in the program associated with .txt. A missing log
             ' file or a missing association ends in the message below.
-            Dim processPecification As New System.Diagnostics.Process()
-            processPecification.StartInfo.FileName = errorlogfile
-            processPecification.Start()
+            Dim logprocess As New System.Diagnostics.Process()
+            logprocess.StartInfo.FileName = errorlogfile
+            logprocess.Start()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try

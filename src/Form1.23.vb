@@ -24,7 +24,7 @@ Partial Public Class Form1
         MessageBox.Show(strmessage, "Screen capture", MessageBoxButtons.OK)
     End Sub
 
-    Private Sub Deleteallmarkups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Deleteallmarkups2.Click
+    Private Sub Deleteallmarkups2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Deleteallmarkups2.Click
         ' The previous count is kept in lastmcount before the markup count is set to zero.
         lastmcount = mCount
         mCount = 0

@@ -705,9 +705,9 @@ Partial Public Class Form1
         mOptions(mCount) = "text"
         Dim fnt As Font = frmtextinput.TextBox1.Font
         Dim sizef As SizeF = gpb.MeasureString(txt, fnt)
-        Dim mWidth As Integer = CInt(img.HorizontalResolution / 100)
-        Dim w As Integer = CInt(sizef.Width * mWidth)
-        Dim h As Integer = CInt(sizef.Height * mWidth)
+        Dim dpiscale As Integer = CInt(img.HorizontalResolution / 100)
+        Dim w As Integer = CInt(sizef.Width * dpiscale)
+        Dim h As Integer = CInt(sizef.Height * dpiscale)
         ' Column 16 is 2 for "Align: Right" (index 1) and 1 for "Align: Center" (index 2). Paint
         ' ends or centres such text on X, so X moves right to keep the text starting at the click.
         Dim newrec As Rectangle
@@ -723,7 +723,7 @@ Partial Public Class Form1
         End If
         mPaths(mCount) = New GraphicsPath
         mPaths(mCount).AddRectangle(newrec)
-        mFonts(mCount) = New Font(fnt.Name, fnt.Size * mWidth, fnt.Style)
+        mFonts(mCount) = New Font(fnt.Name, fnt.Size * dpiscale, fnt.Style)
         mArray(mCount, 2) = angle
         frmtextinput.textrotation = angle
         ' As after the window's OK button: typing or going back to the window re-arms the tool.

@@ -586,7 +586,7 @@ Partial Public Class Form1
             Dim xchange As Single
             Dim ychange As Single
 
-            Dim tangle As Single
+            Dim angle As Single
 
             Dim hypo1 As Single
             Dim hypo2 As Single
@@ -600,39 +600,39 @@ Partial Public Class Form1
                 xchange = ex - startpoint.X
                 ychange = ey - startpoint.Y
 
-                tangle = 0
+                angle = 0
                 ' Angles run clockwise from straight up with screen y pointing down: right is 90,
                 ' down 180, left 270.
                 If (ex - startpoint.X) > 0 Then
                     If (ey - startpoint.Y) > 0 Then
                         'this is section 3
                         hypo1 = Math.Sqrt(xchange * xchange + ychange * ychange)
-                        tangle = Math.Acos(xchange / hypo1) * 180 / Math.PI
-                        tangle = 90 + tangle
+                        angle = Math.Acos(xchange / hypo1) * 180 / Math.PI
+                        angle = 90 + angle
                     Else
                         'this is section 1
                         hypo2 = Math.Sqrt(xchange * xchange + ychange * ychange)
-                        tangle = (Math.Acos(xchange / hypo2)) * 180 / Math.PI
-                        tangle = 90 - tangle
+                        angle = (Math.Acos(xchange / hypo2)) * 180 / Math.PI
+                        angle = 90 - angle
                     End If
                 Else
                     If (ey - startpoint.Y) > 0 Then
                         'this is section 4
                         hypo4 = Math.Sqrt(xchange * xchange + ychange * ychange)
-                        tangle = Math.Acos(ychange / hypo4) * 180 / Math.PI
-                        tangle = 180 + tangle
+                        angle = Math.Acos(ychange / hypo4) * 180 / Math.PI
+                        angle = 180 + angle
                     Else
                         'this is section 2
                         hypo3 = Math.Sqrt(xchange * xchange + ychange * ychange)
-                        tangle = (Math.Acos(xchange / hypo3)) * 180 / Math.PI
+                        angle = (Math.Acos(xchange / hypo3)) * 180 / Math.PI
                         ' dx = -20, dy = -20 gives 450 - 135 = 315; a move straight up lands here
                         ' with dx = 0 and returns 360, not 0.
-                        tangle = 450 - tangle
+                        angle = 450 - angle
                     End If
                 End If
 
 
-                calculateangle = tangle
+                calculateangle = angle
 
             Else
                 calculateangle = 0

@@ -184,7 +184,7 @@ Public Class FormConfirmation
         Label2.Text = t
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Buttonundo.Click
+    Private Sub Buttonundo_Click(sender As Object, e As EventArgs) Handles Buttonundo.Click
         undo()
     End Sub
 

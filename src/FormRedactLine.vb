@@ -1,5 +1,5 @@
 Public Class FormRedactLine
-    Private Sub FormRedact_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FormRedactLine_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         ' Activated runs every time this window regains focus, so the mode from Tag and the
         ' drawing pointer are reapplied each time.
@@ -15,7 +15,7 @@ Public Class FormRedactLine
 
     End Sub
 
-    Private Sub FormRedact_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormRedactLine_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         operationtype = ""
         frmMain.PictureBox2.Cursor = Cursors.Default
         If currentitem = 0 Then
@@ -63,7 +63,7 @@ Public Class FormRedactLine
 
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxColor.Click
+    Private Sub PictureBoxColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxColor.Click
         frmMain.ColorDialog1.FullOpen = False
         If frmMain.ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             If CheckBoxTransparent.Checked = True Then

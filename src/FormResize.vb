@@ -505,7 +505,7 @@ Public Class FormResize
         End Try
     End Sub
 
-    Private Sub ButtonAdjustments_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCloseGap.Click
+    Private Sub ButtonCloseGap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCloseGap.Click
         frmMain.closepath()
     End Sub
 

@@ -1,5 +1,5 @@
 Public Class FormSaveMain
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSavePage.Click
+    Private Sub ButtonSavePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSavePage.Click
         ' Refused while ranges are typed, so typed ranges are not silently dropped.
         If TextBox1.Text.Trim <> "" Then
             MessageBox.Show("The page specification field must be blank.", "Page selection", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -268,7 +268,7 @@ Public Class FormSetup
     ''' showthumbnails is called only when the box disagrees with thumbsenabled. When Load sets the
     ''' box to the current value, no call is made.
     ''' </summary>
-    Private Sub CheckBoxThumbsEnabled_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxThumbnails.CheckedChanged
+    Private Sub CheckBoxThumbnails_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxThumbnails.CheckedChanged
         If CheckBoxThumbnails.Checked Then
             If Not thumbsenabled Then
                 frmMain.showthumbnails()

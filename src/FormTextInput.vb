@@ -27,13 +27,13 @@ Public Class FormTextInput
         frmMain.PictureBoxHelp.Refresh()
     End Sub
 
-    Private Sub MyInputboxSmall_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FormTextInput_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Insert Then
             TextBox1.Text = textrecall1
         End If
     End Sub
 
-    Private Sub MyInputboxSmall_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormTextInput_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             If textrecall1 <> "" Then
                 ButtonTextRecall.Enabled = True
@@ -146,12 +146,12 @@ Public Class FormTextInput
                 ' The scale is rounded to a whole number. For example, 300 dpi gives 3 and 96 dpi
                 ' gives 1, while 150 dpi gives 2 because CInt rounds halves to even. Below 50 dpi
                 ' it becomes 0 and the rectangle has no size.
-                Dim mWidth As Integer = CInt(img.HorizontalResolution / 100)
-                Dim rectAnnot = New Rectangle(CInt(rectFAnnot.X), CInt(rectFAnnot.Y), CInt(sizefAnnot.Width * mWidth), CInt(sizefAnnot.Height * mWidth))
+                Dim dpiscale As Integer = CInt(img.HorizontalResolution / 100)
+                Dim rectAnnot = New Rectangle(CInt(rectFAnnot.X), CInt(rectFAnnot.Y), CInt(sizefAnnot.Width * dpiscale), CInt(sizefAnnot.Height * dpiscale))
                 mPaths(currentitem) = New Drawing2D.GraphicsPath
                 mPaths(currentitem).AddRectangle(rectAnnot)
                 ' The font is scaled by the same rounded factor as the box, as for new notes.
-                mFonts(currentitem) = New Drawing.Font(fnt2.Name, fnt2.Size * mWidth, fnt2.Style)
+                mFonts(currentitem) = New Drawing.Font(fnt2.Name, fnt2.Size * dpiscale, fnt2.Style)
                 ' Edits take the shared ColorText, while new notes take the text box colour.
                 mColors(currentitem) = ColorText
                 Me.Close()
@@ -176,23 +176,23 @@ Public Class FormTextInput
                 mOptions(mCount) = "text"
                 Dim sizef As SizeF = gpb.MeasureString(mText(mCount), fnt)
                 mPaths(mCount) = New Drawing2D.GraphicsPath
-                Dim mWidth As Integer = CInt(img.HorizontalResolution / 100)
+                Dim dpiscale As Integer = CInt(img.HorizontalResolution / 100)
                 If frmtextinput.AlignmentListBox.SelectedIndex = 1 Then
                     mArray(mCount, 16) = 2
                     ' For right alignment the box starts one scaled text width past the 20-pixel
                     ' margin. With width 100 and scale 3, x is 320; centre gives 170 and left
                     ' gives 20.
-                    newrec = New Rectangle(CInt(20 + sizef.Width * mWidth), 20, CInt(sizef.Width * mWidth), CInt(sizef.Height * mWidth))
+                    newrec = New Rectangle(CInt(20 + sizef.Width * dpiscale), 20, CInt(sizef.Width * dpiscale), CInt(sizef.Height * dpiscale))
                 ElseIf frmtextinput.AlignmentListBox.SelectedIndex = 2 Then
                     mArray(mCount, 16) = 1
-                    newrec = New Rectangle(CInt(20 + sizef.Width * mWidth / 2), 20, CInt(sizef.Width * mWidth), CInt(sizef.Height * mWidth))
+                    newrec = New Rectangle(CInt(20 + sizef.Width * dpiscale / 2), 20, CInt(sizef.Width * dpiscale), CInt(sizef.Height * dpiscale))
                 Else
                     mArray(mCount, 16) = 0
-                    newrec = New Rectangle(20, 20, CInt(sizef.Width * mWidth), CInt(sizef.Height * mWidth))
+                    newrec = New Rectangle(20, 20, CInt(sizef.Width * dpiscale), CInt(sizef.Height * dpiscale))
                 End If
                 mPaths(mCount).AddRectangle(newrec)
                 ' New notes scale the font by the rounded factor, the same one used for the box.
-                mFonts(mCount) = New Drawing.Font(fnt.Name, fnt.Size * mWidth, fnt.Style)
+                mFonts(mCount) = New Drawing.Font(fnt.Name, fnt.Size * dpiscale, fnt.Style)
                 mvalidate(mCount) = True
                 frmMain.PictureBox2.Refresh()
                 frmMain.PictureBox2.Cursor = Cursors.Default
