@@ -60,12 +60,12 @@ Partial Public Class Form1
         dragpen2 = New System.Drawing.Pen(System.Drawing.Color.Blue, 2.0F)
         dragpen1 = New System.Drawing.Pen(System.Drawing.Color.Red, 2.0F)
 
-        'Dieser Aufruf ist für den Windows Form-Designer erforderlich.
+        'This call is required by the Windows Form Designer.
         InitializeComponent()
 
     End Sub
 
-    'Die Form überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    'Form overrides dispose to clean up the component list.
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Managed components are released only on an explicit Dispose, not when called from the
         ' finalizer.

@@ -8,7 +8,7 @@ Imports System.Drawing.Drawing2D
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Deklaration "
+#Region " Declarations "
 #End Region
 
 End Class
